@@ -1,0 +1,50 @@
+Partial Class frmSettingDS54
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents DS54_15 As System.Windows.Forms.TextBox
+    Public WithEvents DS54_13 As System.Windows.Forms.TextBox
+    Public WithEvents DS54_11 As System.Windows.Forms.TextBox
+    Public WithEvents DS54_9 As System.Windows.Forms.TextBox
+    Public WithEvents DS54_7 As System.Windows.Forms.TextBox
+    Public WithEvents DS54_5 As System.Windows.Forms.TextBox
+    Public WithEvents DS54_3 As System.Windows.Forms.TextBox
+    Public WithEvents DS54_1 As System.Windows.Forms.TextBox
+    Public WithEvents Label8 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_36 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_35 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_34 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_33 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_32 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_31 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_30 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_29 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_28 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_27 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_26 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_25 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_24 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_23 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_22 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_21 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_20 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_19 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_18 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_17 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_16 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_15 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_14 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_13 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_12 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_11 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_10 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_9 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_8 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_7 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_6 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_5 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_4 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_3 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_2 As System.Windows.Forms.Label
+    Public WithEvents DSAdrTxt_1 As System.Windows.Forms.Label
+    Public WithEvents Label45 As System.Windows.Forms.Label
+End Class
