@@ -1,4 +1,5 @@
 Imports System.Reflection
+Imports System.Diagnostics
 
 Public Class About
 

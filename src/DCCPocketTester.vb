@@ -889,7 +889,7 @@ PortNotAvailable:
     ''' <summary>
     ''' Blocks the calling thread for the given number of milliseconds.
     ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" Alias "Sleep" (ByVal dwMilliseconds As Integer)
+    Private Shared Sub Sleep(ByVal dwMilliseconds As Integer) : System.Threading.Thread.Sleep(dwMilliseconds) : End Sub
 #End Region
 
 

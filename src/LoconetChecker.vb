@@ -103,6 +103,7 @@ Public Class LoconetChecker
         Analog = 15
         Voltage = 16
         Statistik = 17
+        Output_Repeat = 18
     End Enum
 
     Public Structure sensor
@@ -533,11 +534,11 @@ Public Class LoconetChecker
             'BaudeRate settings:
 
             Select Case LocoNetBaudRate
-                Case "MS100_16457"
+                Case "MS100_16457", "16457"
                     LoconetAPI.BaudRate = BaudRate.MS100_16457
-                Case "LocoBuffer_19200"
+                Case "LocoBuffer_19200", "19200"
                     LoconetAPI.BaudRate = BaudRate.LocoBuffer_19200
-                Case "LocoBuffer_57600"
+                Case "LocoBuffer_57600", "57600"
                     LoconetAPI.BaudRate = BaudRate.LocoBuffer_57600
             End Select
 
@@ -982,15 +983,15 @@ Public Class LoconetChecker
         Dim objSwitchInput As RRAutoLib.Loconet.PkSwitchInput
 
 
-        ' Handle hooks:
-        If objPacket.OpCode = OpCodes.OpcPeerXfer And objPacket.Bytes(2) = 127 Then
-            ObjAssignHooks = New frmSendMessageThrottle.PkThrottleMsg()
-            CType(objPacket, RRAutoLib.Loconet.Packet).Bytes.CopyTo(ObjAssignHooks.Bytes, 0)
-            objPacket = ObjAssignHooks
-        ElseIf objPacket.OpCode = OpCodes.OpcPeerXfer And objPacket.Bytes(1) = 10 And objPacket.Bytes(2) = 127 Then
+        ' Handle hooks (the 10-byte status first, as the throttle message test matches it too):
+        If objPacket.OpCode = OpCodes.OpcPeerXfer And objPacket.Bytes(1) = 10 And objPacket.Bytes(2) = 127 Then
             ObjStatusHooks = New frmSendMessageThrottle.PkThrottleStatus()
             CType(objPacket, RRAutoLib.Loconet.Packet).Bytes.CopyTo(ObjStatusHooks.Bytes, 0)
             objPacket = ObjStatusHooks
+        ElseIf objPacket.OpCode = OpCodes.OpcPeerXfer And objPacket.Bytes(2) = 127 Then
+            ObjAssignHooks = New frmSendMessageThrottle.PkThrottleMsg()
+            CType(objPacket, RRAutoLib.Loconet.Packet).Bytes.CopyTo(ObjAssignHooks.Bytes, 0)
+            objPacket = ObjAssignHooks
         End If
 
 
@@ -1314,7 +1315,7 @@ Public Class LoconetChecker
                 ' identification or autostart.
                 myTimerInterface.Enabled = False
                 myTimerInterface.Stop()
-                RemoveHandler myTimerDCS.Tick, AddressOf TimerEventInterface
+                RemoveHandler myTimerInterface.Tick, AddressOf TimerEventInterface
                 RemoveHandler LoconetAPI.RxPacketOnSyncThread, AddressOf RxPacketDCSMain
                 IntVar1 = objPeerXfer.Data(2) * 256 * 256 + objPeerXfer.Data(3) * 256 + objPeerXfer.Data(4)
                 IntVar2 = objPeerXfer.Data(6) * 256 * 256 + objPeerXfer.Data(7) * 256 + objPeerXfer.Data(8)

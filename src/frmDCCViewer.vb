@@ -52,7 +52,7 @@ Public Class frmDCCViewer
     Private DCCmessage_hold As Boolean
     Private DCCSplitMittePos As Short
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
+    Private Shared Sub Sleep(ByVal dwMilliseconds As Integer) : System.Threading.Thread.Sleep(dwMilliseconds) : End Sub
 
     Private Shared myTimer_Refresh As New System.Windows.Forms.Timer
 

@@ -8,9 +8,6 @@ Partial Public Class frmSettingsHW
     ''' These are used as plain indices: 21 and 34 index DCS_OPSW, and 14 indexes both DCS_OPSW and
     ''' packet byte 14.
     ''' </summary>
-    Private Const ConstNumberOPSWDS64 As Integer = 21
-    Private Const ConstNumberPMLogic As Integer = 14
-    Private Const ConstNumberDS64Logic As Integer = 34
     'Gridflex colors
 
     'Handle selected cells in grid.

@@ -346,7 +346,7 @@ Partial Public Class frmSettingsHW
                     line = line + 1
                 Else
                     DS64_OPSW(0, g).active = False
-                    DS64_OPSW(0, g).grid_line = line
+                    DS64_OPSW(0, g).grid_line = 999
                 End If
             Next g
         Else
@@ -446,7 +446,7 @@ Partial Public Class frmSettingsHW
                     line = line + 1
                 Else
                     PM_OPSW(0, g).active = False
-                    PM_OPSW(0, g).grid_line = line
+                    PM_OPSW(0, g).grid_line = 999
                 End If
             Next g
         Else

@@ -17,7 +17,6 @@ Partial Public Class frmSettingsHW
     ''' fields stored under each "PM_Logic&lt;number&gt;" registry value, or the compare parse
     ''' fails.
     ''' </summary>
-    Private Const ConstNumberPMLogic As Integer = 14
 
 #End Region
 

@@ -9,10 +9,6 @@ Partial Public Class frmSettingsHW
     ''' Switch and field counts per board. Stored strings must hold at least this many fields or
     ''' parsing runs out of ";".
     ''' </summary>
-    Private Const ConstNumberOPSWBDL As Integer = 45
-    Private Const ConstNumberOPSWDS64 As Integer = 21
-    Private Const ConstNumberPMLogic As Integer = 14
-    Private Const ConstNumberDS64Logic As Integer = 34
 
 #End Region
 
@@ -67,9 +63,9 @@ Partial Public Class frmSettingsHW
 
                 'DS64 binary
                 For j = 0 To 7
-                    ' Each route value holds "index;status;" pairs, every field ending in ";". Odd
-                    ' pairs fill value1/status1 at slot j*4+17 and even pairs fill value2/status2
-                    ' at slot j*4+16; for j=2 that is slots 25 and 24. Pairs past the eighth are
+                    ' Each route value holds "value;status;" pairs, every field ending in ";", as
+                    ' saved: pairs 2k-1 and 2k fill value1/status1 and value2/status2 of slot
+                    ' j*4+16+k-1; for j=2 pairs 3 and 4 go to slot 25. Pairs past the eighth are
                     ' read but not stored.
                     ds64_get_idx = ks.GetValue("DS64" & ds64_boards(i).number & "_R" & j)
                     idx = 0
@@ -84,7 +80,7 @@ Partial Public Class frmSettingsHW
                         destr_pos = value2.IndexOf(";")
                         value = value2.Substring(0, destr_pos)
                         value2 = value2.Remove(0, destr_pos + 1)
-                        tmp = idx Mod 2
+                        tmp = (idx - 1) \ 2
                         Select Case idx
                             Case 1, 3, 5, 7
                                 DS64Idx_default(i, (j * 4) + 16 + tmp).value1 = idx_value1

@@ -8,12 +8,10 @@ Partial Public Class frmSettingsHW
     ''' Each decoder has switches 1 to 21; 21 is also used directly as the index of the last switch
     ''' (the B1/B2 message choice).
     ''' </summary>
-    Private Const ConstNumberOPSWDS64 As Integer = 21
     ''' <summary>
     ''' 14 is used both as the logic index of the start-up combo and, for the priority combo, as
     ''' switch index 14.
     ''' </summary>
-    Private Const ConstNumberPMLogic As Integer = 14
 
     ''' <summary>
     ''' Styles cell (y, x) as reset to default and writes the matching switch states for logic entry

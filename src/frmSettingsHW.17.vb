@@ -6,8 +6,6 @@ Partial Public Class frmSettingsHW
     ''' <summary>
     ''' This is the highest OPSW number walked per board before the route indexes are scanned.
     ''' </summary>
-    Const ConstNumberOPSWDS64 As Integer = 27 - 6
-    Const ConstNumberPMLogic As Integer = 19 - 5
 
     'All_Modules:true
     'DS64_Nr:unsichtbar!!! Array Adress of DS in Adress_DS

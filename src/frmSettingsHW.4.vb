@@ -8,13 +8,7 @@ Partial Public Class frmSettingsHW
     ''' (14) for bit 32 of byte 4 and ConstNumberOPSWDCS (72) for bit 128 of byte 12. Changing one
     ''' moves which switch that bit lands on.
     ''' </summary>
-    Private Const ConstNumberOPSWBDL As Integer = 46 - 1
-    Private Const ConstNumberOPSWDS64 As Integer = 22 - 1
     Private Const ConstNumberOPSWDCS As Integer = 72
-    Private Const ConstNumberPMLogic As Integer = 15 - 1
-    Private Const ConstNumberDS64Logic As Integer = 35 - 1
-    Private Const ConstNumberDCSLogic As Integer = 33 - 1
-    Private Const ConstNumberDS64Index As Integer = 48 - 1
 
 #Region " DCS OPSW "
 

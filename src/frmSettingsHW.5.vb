@@ -5,9 +5,6 @@ Partial Public Class frmSettingsHW
     ''' These constants are also used as switch numbers into DCS_OPSW in dcs_opsw_update (21, 14 and
     ''' 34), so changing one changes which switch that code reads.
     ''' </summary>
-    Private Const ConstNumberOPSWDS64 As Integer = 21
-    Private Const ConstNumberPMLogic As Integer = 14
-    Private Const ConstNumberDS64Logic As Integer = 34
 
 
     '-----------------------------------------------------------------------------

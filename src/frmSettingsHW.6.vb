@@ -10,11 +10,9 @@ Partial Public Class frmSettingsHW
     ''' Highest option-switch number per detector board; RxPacketBDL stops scanning a board past
     ''' this value.
     ''' </summary>
-    Private Const ConstNumberOPSWBDL As Integer = 45
     ''' <summary>
     ''' Opcode value that RxPacketBDL handles; every other received packet is ignored.
     ''' </summary>
-    Private Const ConstNumberPMLogic As Integer = 14
 
 
     ''' <summary>

@@ -11,16 +11,10 @@ Partial Public Class frmSettingsHW
 
 #Region "Declarations"
 
-    Private Const ConstNumberOPSWBDL As Integer = 45
-    Private Const ConstNumberOPSWDS64 As Integer = 21
-    Private Const ConstNumberPMLogic As Integer = 14
-    Private Const ConstNumberDS64Logic As Integer = 34
-    Private Const ConstNumberDCSLogic As Integer = 32
     ''' <summary>
     ''' Highest DS64Idx index: 0 and 1 hold switch addresses, and 16 to 47 hold routes, four indices
     ''' per route.
     ''' </summary>
-    Private Const ConstNumberDS64Index As Integer = 47
 
 #End Region
 

@@ -342,10 +342,10 @@ Partial Public Class frmSettingsHW
             ") and OPSW# " & Pending_OPSW_PM.OPSW & " does not exist!  Skip this PM-Module?", "Reading OPSW from PM", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Stop)
             If msgbox_return = MsgBoxResult.Yes Then
                 retry_counter_PM = 0
-                ' On Yes the next PM is chosen by adding 1 to the board number, not through
-                ' pm_boards. It starts again at OPSW 1.
+                ' On Yes the next PM in the list is taken through PM_Adr, as for BDL and DS64.
+                ' It starts again at OPSW 1.
                 If Adr_PM(Pending_OPSW_PM.PM_Nr) < Number_of_PM Then
-                    Pending_OPSW_PM.PM_Nr += 1
+                    Pending_OPSW_PM.PM_Nr = PM_Adr(Adr_PM(Pending_OPSW_PM.PM_Nr) + 1)
                     Pending_OPSW_PM.OPSW = 1
                     send_ops_pm()
                 Else
@@ -387,7 +387,7 @@ Partial Public Class frmSettingsHW
             If msgbox_return = MsgBoxResult.Yes Then
                 retry_counter_SE = 0
                 If Adr_Se(Pending_OPSW_SE.SE_Nr) < Number_of_SE Then
-                    Pending_OPSW_SE.SE_Nr += 1
+                    Pending_OPSW_SE.SE_Nr = Se_Adr(Adr_Se(Pending_OPSW_SE.SE_Nr) + 1)
                     Pending_OPSW_SE.OPSW = 1
                     send_ops_se()
                 Else

@@ -3,9 +3,6 @@ Partial Public Class frmSettingsHW
     Inherits System.Windows.Forms.Form
 
     ' grid constants 
-    Const ConstNumberOPSWDS64 As Integer = 21
-    Const ConstNumberPMLogic As Integer = 14
-    Const ConstNumberDS64Logic As Integer = 34
 
     '  ds64 definitions
 

@@ -1,5 +1,4 @@
 Imports RRAutoLib.Loconet
-Imports System.Diagnostics
 Imports System.Drawing.Color
 Imports System.Drawing.Font
 Imports System.Threading
