@@ -12,7 +12,7 @@ Public Class DCCPocketTester
     Public Shared DCCComPort, DCCBaudRate As String
     Public Shared ComBaudRateDCC, ComPortDCC As Integer
 
-    Public Shared DCCPort As New IO.Ports.SerialPort
+    Public Shared DCCPort As New DCCSerialPort
 
     Public Shared myTimer_Connect As New Timer()
     Public Shared myTimer_Stat As New Timer()
@@ -860,7 +860,7 @@ PortNotAvailable:
             Case "Viewer"
                 DCC_Viewer = False
                 ' S stops the ongoing output started with T.
-                DCCPort.WriteLine("S")
+                If DCCPort.IsOpen Then DCCPort.WriteLine("S")
 
             Case "Statistic"
                 DCC_Statistic = False
@@ -889,7 +889,9 @@ PortNotAvailable:
     ''' <summary>
     ''' Blocks the calling thread for the given number of milliseconds.
     ''' </summary>
-    Private Shared Sub Sleep(ByVal dwMilliseconds As Integer) : System.Threading.Thread.Sleep(dwMilliseconds) : End Sub
+    Private Shared Sub Sleep(ByVal dwMilliseconds As Integer)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 #End Region
 
 

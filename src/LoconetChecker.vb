@@ -328,7 +328,7 @@ Public Class LoconetChecker
     Private nr_name As String
     Private key As Microsoft.Win32.RegistryKey
     Public Shared opcode_filter(29) As Boolean
-    Public Shared DCCopcode_filter(11) As Boolean
+    Public Shared DCCopcode_filter(18) As Boolean
     Public Shared filtering_flag As Boolean = False
     Public Shared DCCfiltering_flag As Boolean = False
     Private LogLoconet As Boolean = False
@@ -651,7 +651,7 @@ Public Class LoconetChecker
     ''' Loads the ALM database grid from alm.dat and copies its rows into almData. A file found at
     ''' C:\alm.dat is moved into StartupPath first; Move fails if alm.dat already exists there.
     ''' </summary>
-    Private Sub ALMDb_Load()
+    Friend Sub ALMDb_Load()
         ALMGrid.Cols(6).Visible = True
         If System.IO.File.Exists("C:\alm.dat") Then
             System.IO.File.Move("C:\alm.dat", config_file)
@@ -789,8 +789,8 @@ Public Class LoconetChecker
 
     Private Sub MenuItemBDL_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItemBDL.Click
         Dim registry_pointer As System.Drawing.Point
-        ' Setting bdl_viewer makes RxLoconetPacket pass input, switch input, multisense and
-        ' security packets to this window.
+        ' Setting bdl_viewer makes RxLoconetPacket pass input, switch input, multisense,
+        ' security, peer transfer and slot cancel packets to this window.
         If frmBDLActive = False Then
             frmBDLMask = New frmBDL
             frmBDLActive = True
@@ -1019,14 +1019,11 @@ Public Class LoconetChecker
                 If objMultiSense.Type = MultiSenseType.MsTransponding Or objMultiSense.Type = MultiSenseType.MsTranspondingAlt Then
                     port = CShort(objMultiSense.TrDevAddress)
 
-                    ' The / operator gives a Double, and CShort rounds it half to even. Block 3
-                    ' gives 2 and block 5 gives 3. An even block lands on .5, so block 4 gives 2
-                    ' and block 6 gives 4.
-                    adr_dec = CShort((objMultiSense.TrBlock + 1) / 2)
+                    ' Two blocks per input: blocks 3 and 4 give 2, blocks 5 and 6 give 3.
+                    adr_dec = CShort((objMultiSense.TrBlock + 1) \ 2)
                     dcc_adr = CShort(objMultiSense.TrDCCAddress)
-                    ' Adr_DS has indices 0 to ConstNumberAdr (512), so a device address above that
-                    ' throws.
-                    port_ds = Adr_DS(port)
+                    ' The zone's id is the device (BDL) address, as a detection section's id is.
+                    port_ds = port
                     If almdb_loaded Then
                         Dim i As Integer = 0
                         ' This is a linear search over rows 1 to number_of_almdata. error_flag
@@ -1214,7 +1211,8 @@ Public Class LoconetChecker
             ' are turned into a zone index first.
             Select Case objPacket.OpCode
                 Case OpCodes.OpcLocoAdr, OpCodes.OpcSwAck, OpCodes.OpcSwState, OpCodes.OpcRqSlotData, OpCodes.OpcOutputReport, OpCodes.OpcInputReport, _
-                    OpCodes.OpcLongAck, OpCodes.OpcSlotStatus1, OpCodes.OpcConsistFunc, OpCodes.OpcSlotStatus2, OpCodes.OpcWrSlotData, OpCodes.OpcSwRep, OpCodes.OpcRdWrSlotData
+                    OpCodes.OpcLongAck, OpCodes.OpcSlotStatus1, OpCodes.OpcConsistFunc, OpCodes.OpcSlotStatus2, OpCodes.OpcWrSlotData, OpCodes.OpcSwRep, OpCodes.OpcRdWrSlotData, _
+                    OpCodes.LOCO_SPD, OpCodes.LOCO_DIRF, OpCodes.LOCO_SND, OpCodes.LOCO_IMM_PACKET, OpCodes.MOVE_SLOTS, OpCodes.LINK_SLOTS, OpCodes.UNLINK_SLOTS
                     Call frmSlotsMask.SlotMsg(time, objPacket)
                 Case OpCodes.OpcMultiSense
                     objMultiSense = CType(objPacket, RRAutoLib.Loconet.PkMultiSense)
@@ -1229,7 +1227,7 @@ Public Class LoconetChecker
         ' The BDL viewer receives the same address, state and comment computed above.
         If bdl_viewer Then
             Select Case (objPacket.OpCode)
-                Case OpCodes.OpcInput, OpCodes.OpcSwitchInput, OpCodes.OpcMultiSense, OpCodes.OpcSecurityElem
+                Case OpCodes.OpcInput, OpCodes.OpcSwitchInput, OpCodes.OpcMultiSense, OpCodes.OpcSecurityElem, OpCodes.OpcPeerXfer, OpCodes.OPC_SL_CANCEL
                     Call frmBDLMask.BDLDispMsg(LoconetMsgNr, time, objPacket, DS54_Address, stateText, comment)
             End Select
         End If

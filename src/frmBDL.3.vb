@@ -121,11 +121,11 @@ Partial Public Class frmBDL
         'check for double addresses BDL & DS64 or DS54
         '----------------------------------------------
         For i = 1 To Number_DS
-            ' Adr_DS maps a board address to the first row that uses it. A later row with the same
-            ' address sets the flag instead. SIGM10 rows are left out of this check. Addresses
-            ' must lie within 1 to 512.
+            ' Adr_DS maps a board address to the first row that uses it (DS64 rows map
+            ' themselves in DS64_convert). A later row with the same address sets the flag
+            ' instead. SIGM10 rows are left out of this check. Addresses must lie within 1 to 512.
             If DS_Msg(i, 0, 1).board_type <> sensor_type.SIGM10 Then
-                If Adr_DS(DS_Adr(i)) = 0 Then
+                If Adr_DS(DS_Adr(i)) = 0 Or Adr_DS(DS_Adr(i)) = i Then
                     Adr_DS(DS_Adr(i)) = i
                 Else
                     bdl_double_address = True
@@ -463,7 +463,7 @@ Partial Public Class frmBDL
         ' here. Otherwise it keeps firing against a closed form.
         myTimer_Refresh.Stop()
         frmBDLActive = False
-        bdl_viewer = True
+        bdl_viewer = False
         'Turn automatic grid refresh  off
         RemoveHandler myTimer_Refresh.Tick, AddressOf Me.TimerEventProcessor_Update_Grid
 

@@ -13,7 +13,7 @@ Partial Public Class frmBDL
 
         Select Case objPacket.OpCode
 
-            Case Loconet.OpCodes.OPC_SL_RD_DATA
+            Case Loconet.OpCodes.OpcSecurityElem
                 Dim objPkSecurityElem As Loconet.PkSecurityElem = objPacket
                 Dim intSEAddress As Short = objPkSecurityElem.Address
                 Dim strBytes As String = objPkSecurityElem.BytesToString(True)
@@ -87,9 +87,8 @@ Partial Public Class frmBDL
 
                     board_nr = objPkMultiSense.TrDevAddress
                     detector_nr = objPkMultiSense.TrBlock
-                    ' "/" is floating-point division and storing in Short rounds, halves to even,
-                    ' e.g. detector 3 gives input 2 and detector 5 gives input 3.
-                    input_nr = (detector_nr + 1) / 2
+                    ' Two detectors per input: detectors 3 and 4 give input 2, 5 and 6 give input 3.
+                    input_nr = (detector_nr + 1) \ 2
                     transp_nr = objPkMultiSense.TrDCCAddress
                     DS_nr = Adr_DS(board_nr)
 
@@ -554,7 +553,6 @@ Partial Public Class frmBDL
                                     Loop
                                     If transp_nr = transp_msg(l).transp_nr Then
                                         If transp_msg(l).last_state = transp_state Then
-                                            transp_msg(l).counter = transp_msg(l).counter = transp_msg(l).counter
                                             updated_transp = True
                                         Else
                                             transp_msg(l).last_state = transp_state

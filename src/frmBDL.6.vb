@@ -303,8 +303,8 @@ Partial Public Class frmBDL
             ' group 1. DS64 numbers 1 and 2 therefore share group 1 as its two halves.
             effective_adress = CShort(((ds64_adr - 4 - 1) / 8) + 1)
         End If
-        If LoconetChecker.DS_Adr(effective_adress) <> 0 Then
-            count_loop = LoconetChecker.DS_Adr(effective_adress)
+        If LoconetChecker.Adr_DS(effective_adress) <> 0 Then
+            count_loop = LoconetChecker.Adr_DS(effective_adress)
         Else
             LoconetChecker.Number_DS += 1
             count_loop = LoconetChecker.Number_DS
@@ -312,6 +312,7 @@ Partial Public Class frmBDL
         ' These writes happen even when a clash message follows, so the entry takes this address
         ' regardless.
         LoconetChecker.DS_Adr(count_loop) = effective_adress
+        LoconetChecker.Adr_DS(effective_adress) = count_loop
         LoconetChecker.DS_Msg(count_loop, 0, 1).counter = effective_adress
         If sensor = LoconetChecker.sensor_type.DS64_1 Then
             Select Case LoconetChecker.DS_Msg(count_loop, 0, 1).board_type

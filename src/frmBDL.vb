@@ -95,7 +95,9 @@ Partial Public Class frmBDL
     ''' Win32 Sleep blocks the calling thread. Called from the UI thread, it freezes the window and
     ''' its timer ticks for the whole wait.
     ''' </summary>
-    Private Shared Sub Sleep(ByVal dwMilliseconds As Integer) : System.Threading.Thread.Sleep(dwMilliseconds) : End Sub
+    Private Shared Sub Sleep(ByVal dwMilliseconds As Integer)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
     ''' <summary>
     ''' Shared, so there is one timer per class rather than one per window: every open frmBDL works
     ''' with these same three timers. Windows Forms timers tick on the UI thread, so a slow tick

@@ -25,7 +25,7 @@ Public Class frmDCCFilter
             ' rows. That keeps opcode_tab and the list rows in step.
             If opc.ToString.Length > 1 Then
                 opcode_tab(compteur) = opc
-                If opcode_filter(opc) Then
+                If DCCopcode_filter(opc) Then
                     CheckedListBoxFilter.Items.Add(opc.ToString, True)
                 Else
                     CheckedListBoxFilter.Items.Add(opc.ToString, False)
@@ -42,16 +42,16 @@ Public Class frmDCCFilter
             DCCfiltering_flag = False
         End If
 
-        ' With filtering off, opcode_filter is left unchanged, so earlier selections survive.
+        ' With filtering off, DCCopcode_filter is left unchanged, so earlier selections survive.
         If DCCfiltering_flag = True Then
             Dim compteur As Short
             For compteur = 0 To CheckedListBoxFilter.Items.Count - 1
                 ' The CheckState converts to Boolean: Unchecked is False, while Checked and
                 ' Indeterminate are both True.
                 If CheckedListBoxFilter.GetItemCheckState(compteur) Then
-                    opcode_filter(opcode_tab(compteur)) = True
+                    DCCopcode_filter(opcode_tab(compteur)) = True
                 Else
-                    opcode_filter(opcode_tab(compteur)) = False
+                    DCCopcode_filter(opcode_tab(compteur)) = False
                 End If
             Next compteur
         End If

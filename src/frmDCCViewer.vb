@@ -34,6 +34,7 @@ Public Class frmDCCViewer
     Private SortLokFlag As Boolean = True 'ab 4.09.07
 
     Private cs_changed_bool, cs_changed, cs_white_bool, cs_white As C1.Win.C1FlexGrid.CellStyle
+    Private cs_switch_changed, cs_switch_white As C1.Win.C1FlexGrid.CellStyle
     Private cr As C1.Win.C1FlexGrid.CellRange
     ''' <summary>
     ''' switch_update(row, col) holds the timer ticks of highlight left for SwitchGrid cell (row,
@@ -52,7 +53,9 @@ Public Class frmDCCViewer
     Private DCCmessage_hold As Boolean
     Private DCCSplitMittePos As Short
 
-    Private Shared Sub Sleep(ByVal dwMilliseconds As Integer) : System.Threading.Thread.Sleep(dwMilliseconds) : End Sub
+    Private Shared Sub Sleep(ByVal dwMilliseconds As Integer)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 
     Private Shared myTimer_Refresh As New System.Windows.Forms.Timer
 
@@ -127,7 +130,7 @@ Public Class frmDCCViewer
                         switch_update(row, col) -= 1
                         If switch_update(row, col) = 0 Then
                             cr = SwitchGrid.GetCellRange(row, col)
-                            cr.Style = cs_white
+                            cr.Style = cs_switch_white
                         Else
                             clear = False
                         End If
@@ -170,7 +173,7 @@ Public Class frmDCCViewer
         switch_update(adrSwitch_dcc(adr).display, row_number) = const_display_time
         switch_update(adrSwitch_dcc(adr).display, 0) = 1
         cr = SwitchGrid.GetCellRange(adrSwitch_dcc(adr).display, row_number)
-        cr.Style = cs_changed
+        cr.Style = cs_switch_changed
     End Sub
 
     Private Sub frmDCCViewer_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -316,18 +319,18 @@ Public Class frmDCCViewer
             DccLok(myCounter, 0).Ffunction.F12 = FKey.undefined
         Next
         'Setting Styles
-        cs_changed = SwitchGrid.Styles.Add("changed")
+        cs_switch_changed = SwitchGrid.Styles.Add("changed")
+        cs_switch_changed.BackColor = Color.LightBlue
         cs_changed = LokGrid.Styles.Add("changed")
         cs_changed.BackColor = Color.LightBlue
-        cs_changed_bool = SwitchGrid.Styles.Add("changedBool")
         cs_changed_bool = LokGrid.Styles.Add("changedBool")
         cs_changed_bool.BackColor = Color.LightBlue
         cs_changed_bool.DataType = System.Type.GetType("System.Boolean")
         cs_changed_bool.ImageAlign = C1.Win.C1FlexGrid.ImageAlignEnum.CenterCenter
-        cs_white = SwitchGrid.Styles.Add("default")
+        cs_switch_white = SwitchGrid.Styles.Add("default")
+        cs_switch_white.BackColor = Color.White
         cs_white = LokGrid.Styles.Add("default")
         cs_white.BackColor = Color.White
-        cs_white_bool = SwitchGrid.Styles.Add("whiteBool")
         cs_white_bool = LokGrid.Styles.Add("whiteBool")
         cs_white_bool.BackColor = Color.White
         cs_white_bool.DataType = System.Type.GetType("System.Boolean")
@@ -342,7 +345,7 @@ Public Class frmDCCViewer
 
         MsgCounter = 0
 
-        ' When idle messages are not wanted, the filter starts on with opcode_filter entries 6 and
+        ' When idle messages are not wanted, the filter starts on with DCCopcode_filter entries 6 and
         ' 9 off and the other entries from 1 to 15 on. DCCDspViewer indexes this array by the
         ' opcode value.
         If Not DCCIdleMsg Then
@@ -350,9 +353,9 @@ Public Class frmDCCViewer
             StatusBarViewer.Panels(1).Text = "Filter: ON "
             For myCounter = 1 To 15
                 If myCounter = 6 Or myCounter = 9 Then
-                    opcode_filter(myCounter) = False
+                    DCCopcode_filter(myCounter) = False
                 Else
-                    opcode_filter(myCounter) = True
+                    DCCopcode_filter(myCounter) = True
                 End If
             Next
         Else
@@ -663,7 +666,7 @@ L1:
         Dim myCounter As Integer
         Dim rk As Microsoft.Win32.RegistryKey
 
-        DCCPort.WriteLine("S") 'issue stop DCC Messeage
+        If DCCPort.IsOpen Then DCCPort.WriteLine("S") 'issue stop DCC Messeage
         Sleep(2000)
 
         myTimer_Refresh.Stop()
@@ -747,7 +750,7 @@ L1:
         ' messages therefore still use a number, which leaves gaps in Msg#, and they still update
         ' the grids.
         If DCCfiltering_flag Then
-            If Not opcode_filter(DCCMsg.Opcode) Then
+            If Not DCCopcode_filter(DCCMsg.Opcode) Then
                 Exit Sub
             End If
         End If

@@ -102,12 +102,12 @@ Public Class frmMessages
                 ' follow in the loop below, treating the slots as a ring.
                 For i = LoconetChecker.BDL16_Transp(frmBDL.grid_x, frmBDL.grid_y - 16, 1).counter + 1 To 1000
                     If LoconetChecker.BDL16_Transp(frmBDL.grid_x, frmBDL.grid_y - 16, i).state = LoconetChecker.state_transp.detected Then
-                        ' The zone number is (Adr_DS - 1) * 16 + (zone - 1) * 2. For example,
-                        ' Adr_DS = 2 with zone C (3) gives 16 + 4 = 20.
-                        ListBox.Items.Add(LoconetChecker.BDL16_Transp(frmBDL.grid_x, frmBDL.grid_y - 16, i).time_stamp & " Message " & LoconetChecker.BDL16_Transp(frmBDL.grid_x, frmBDL.grid_y - 16, i).msg_counter & "  Zone: " & ((LoconetChecker.Adr_DS(frmBDL.grid_x) - 1) * 16 + ((frmBDL.grid_y - 16) - 1) * 2) & "  DC_Adr: " & LoconetChecker.BDL16_Transp(frmBDL.grid_x, frmBDL.grid_y - 16, i).transp_nr & " was Detected")
+                        ' The zone number is (DS_Adr - 1) * 16 + (zone - 1) * 2. For example,
+                        ' DS_Adr = 2 with zone C (3) gives 16 + 4 = 20.
+                        ListBox.Items.Add(LoconetChecker.BDL16_Transp(frmBDL.grid_x, frmBDL.grid_y - 16, i).time_stamp & " Message " & LoconetChecker.BDL16_Transp(frmBDL.grid_x, frmBDL.grid_y - 16, i).msg_counter & "  Zone: " & ((LoconetChecker.DS_Adr(frmBDL.grid_x) - 1) * 16 + ((frmBDL.grid_y - 16) - 1) * 2) & "  DC_Adr: " & LoconetChecker.BDL16_Transp(frmBDL.grid_x, frmBDL.grid_y - 16, i).transp_nr & " was Detected")
                     End If
                     If LoconetChecker.BDL16_Transp(frmBDL.grid_x, frmBDL.grid_y - 16, i).state = LoconetChecker.state_transp.release Then
-                        ListBox.Items.Add(LoconetChecker.BDL16_Transp(frmBDL.grid_x, frmBDL.grid_y - 16, i).time_stamp & " Message " & LoconetChecker.BDL16_Transp(frmBDL.grid_x, frmBDL.grid_y - 16, i).msg_counter & "  Zone: " & ((LoconetChecker.Adr_DS(frmBDL.grid_x) - 1) * 16 + ((frmBDL.grid_y - 16) - 1) * 2) & "  DC_Adr: " & LoconetChecker.BDL16_Transp(frmBDL.grid_x, frmBDL.grid_y - 16, i).transp_nr & " was Released")
+                        ListBox.Items.Add(LoconetChecker.BDL16_Transp(frmBDL.grid_x, frmBDL.grid_y - 16, i).time_stamp & " Message " & LoconetChecker.BDL16_Transp(frmBDL.grid_x, frmBDL.grid_y - 16, i).msg_counter & "  Zone: " & ((LoconetChecker.DS_Adr(frmBDL.grid_x) - 1) * 16 + ((frmBDL.grid_y - 16) - 1) * 2) & "  DC_Adr: " & LoconetChecker.BDL16_Transp(frmBDL.grid_x, frmBDL.grid_y - 16, i).transp_nr & " was Released")
 
                     End If
                 Next i
@@ -116,10 +116,10 @@ Public Class frmMessages
             ' This loop always runs, after the reused part when there is one.
             For i = 1 To LoconetChecker.BDL16_Transp(frmBDL.grid_x, frmBDL.grid_y - 16, 1).counter
                 If LoconetChecker.BDL16_Transp(frmBDL.grid_x, frmBDL.grid_y - 16, i).state = LoconetChecker.state_transp.detected Then
-                        ListBox.Items.Add(LoconetChecker.BDL16_Transp(frmBDL.grid_x, frmBDL.grid_y - 16, i).time_stamp & " Message " & LoconetChecker.BDL16_Transp(frmBDL.grid_x, frmBDL.grid_y - 16, i).msg_counter & "  Zone: " & ((LoconetChecker.Adr_DS(frmBDL.grid_x) - 1) * 16 + ((frmBDL.grid_y - 16) - 1) * 2) & "  DC_Adr: " & LoconetChecker.BDL16_Transp(frmBDL.grid_x, frmBDL.grid_y - 16, i).transp_nr & " was Detected")
+                        ListBox.Items.Add(LoconetChecker.BDL16_Transp(frmBDL.grid_x, frmBDL.grid_y - 16, i).time_stamp & " Message " & LoconetChecker.BDL16_Transp(frmBDL.grid_x, frmBDL.grid_y - 16, i).msg_counter & "  Zone: " & ((LoconetChecker.DS_Adr(frmBDL.grid_x) - 1) * 16 + ((frmBDL.grid_y - 16) - 1) * 2) & "  DC_Adr: " & LoconetChecker.BDL16_Transp(frmBDL.grid_x, frmBDL.grid_y - 16, i).transp_nr & " was Detected")
                     End If
                 If LoconetChecker.BDL16_Transp(frmBDL.grid_x, frmBDL.grid_y - 16, i).state = LoconetChecker.state_transp.release Then
-                        ListBox.Items.Add(LoconetChecker.BDL16_Transp(frmBDL.grid_x, frmBDL.grid_y - 16, i).time_stamp & " Message " & LoconetChecker.BDL16_Transp(frmBDL.grid_x, frmBDL.grid_y - 16, i).msg_counter & "  Zone: " & ((LoconetChecker.Adr_DS(frmBDL.grid_x) - 1) * 16 + ((frmBDL.grid_y - 16) - 1) * 2) & "  DC_Adr: " & LoconetChecker.BDL16_Transp(frmBDL.grid_x, frmBDL.grid_y - 16, i).transp_nr & " was Released")
+                        ListBox.Items.Add(LoconetChecker.BDL16_Transp(frmBDL.grid_x, frmBDL.grid_y - 16, i).time_stamp & " Message " & LoconetChecker.BDL16_Transp(frmBDL.grid_x, frmBDL.grid_y - 16, i).msg_counter & "  Zone: " & ((LoconetChecker.DS_Adr(frmBDL.grid_x) - 1) * 16 + ((frmBDL.grid_y - 16) - 1) * 2) & "  DC_Adr: " & LoconetChecker.BDL16_Transp(frmBDL.grid_x, frmBDL.grid_y - 16, i).transp_nr & " was Released")
 
                     End If
             Next i

@@ -828,6 +828,7 @@ Partial Class frmOptions
         Me.Controls.Add(Me.TabControlOptions)
         Me.MaximizeBox = False
         Me.Name = "frmOptions"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.Text = "Options"
         CType(Me.NumericUpDownDetectionTime, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.NumericUpDownDCCRefreshStatistic, System.ComponentModel.ISupportInitialize).EndInit()

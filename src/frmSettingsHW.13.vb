@@ -170,6 +170,11 @@ Partial Public Class frmSettingsHW
         ' Handlers are attached before the first send, so a fast reply is still received.
         AddHandler LoconetChecker.LoconetAPI.RxPacketOnSyncThread, AddressOf RxPacketBDL
         AddHandler myTimerAckBDL.Tick, AddressOf TimerEventAckBDL
+        ' Adr_DS and DS_Adr are shared with the DS64 tab, so the BDL map is set again first.
+        For X = 1 To Number_of_BDL
+            DS_Adr(X) = bdl_boards(X).number
+            Adr_DS(DS_Adr(X)) = X
+        Next
         X = 1
         Y = 1
         ' The scan runs switch by switch within a board, then moves to the next board, and stops
@@ -202,7 +207,11 @@ Partial Public Class frmSettingsHW
         ButtonDS64WriteModified.Enabled = False
         AddHandler LoconetChecker.LoconetAPI.RxPacketOnSyncThread, AddressOf RxPacketDS64
         AddHandler myTimerAckDS64.Tick, AddressOf TimerEventAckDS64
-
+        ' Adr_DS and DS_Adr are shared with the BDL tab, so the DS64 map is set again first.
+        For X = 1 To Number_of_DS64
+            DS_Adr(X) = ds64_boards(X).number
+            Adr_DS(DS_Adr(X)) = X
+        Next
         X = 1
         Y = 1
         ' Only switch 7 of the first board is checked for the address warning.

@@ -341,6 +341,42 @@ Partial Public Class frmSettingsHW
     End Sub
 #End Region
 
+#Region "Autodetect"
+    ''' <summary>
+    ''' Starts the hardware detection: RxPacketAutodedect collects the replies into the *_tmp lists
+    ''' for DedectionTime seconds, then TimerEventAutodetect sorts and stores them.
+    ''' </summary>
+    Private Sub HWAutodedect()
+        Number_of_BDLtmp = 0
+        Number_of_DS64tmp = 0
+        Number_of_PMtmp = 0
+        Number_of_SEtmp = 0
+        Number_of_CMLtmp = 0
+        Number_of_LocoIOtmp = 0
+        AddHandler LoconetChecker.LoconetAPI.RxPacketOnSyncThread, AddressOf RxPacketAutodedect
+        AddHandler myTimer_Autodetect.Tick, AddressOf TimerEventAutodetect
+        myTimer_Autodetect.Interval = CInt(DedectionTime) * 1000
+        myTimer_Autodetect.Start()
+        myTimer_Autodetect.Enabled = True
+        ' An option switch read for family 7F: every PM4x, BDL16x, SE8C and DS64 answers with its
+        ' family and model (Type 3).
+        Dim PkMultiSense As New PkMultiSense
+        PkMultiSense.Type = MultiSenseType.PM42
+        PkMultiSense.Bytes(3) = &H7F
+        LoconetChecker.LoconetAPI.TxPacket(PkMultiSense)
+        ' Peer transfers from the PC: read of SV 0 at every LocoIO, and the SV discover request the
+        ' CML boards answer.
+        For Each q() As Integer In New Integer()() {New Integer() {&HE5, &H10, &H50, 0, 1, 0, 2, 0, 0, 0, 0, 0, 0, 0, 0}, _
+                                                    New Integer() {&HE5, &H10, 1, 7, 2, &H10, 0, 0, 0, 0, &H10, 0, 0, 0, 0}}
+            Dim pk As New Packet
+            For k As Integer = 0 To 14
+                pk.Bytes(k) = q(k)
+            Next
+            LoconetChecker.LoconetAPI.TxPacket(pk)
+        Next
+    End Sub
+#End Region
+
 #Region "CML"
     ''' <summary>
     ''' Last stage of the read-all chain (BDL, PM, SE, DS64, CML): lists the CML boards in CML_Grid

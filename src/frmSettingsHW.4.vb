@@ -114,7 +114,7 @@ Partial Public Class frmSettingsHW
         Dim i As Integer = 0
         If debug Then functions.log_message("Loconet Message received")
         Select Case objPacket.OpCode
-            Case RRAutoLib.Loconet.OpCodes.OPC_PEER_XFER
+            Case RRAutoLib.Loconet.OpCodes.OPC_SL_RD_DATA
                 Dim pkData As RRAutoLib.Loconet.PkRdWrSlotData = DirectCast(objPacket, RRAutoLib.Loconet.PkRdWrSlotData)
                 ' Only a reply for slot 127 is treated as the option switch read. Other packets
                 ' are ignored and leave the timer and handler in place.

@@ -16,17 +16,17 @@ Partial Public Class frmSlots
         Dim DCS_OPSW_byte As Integer
 
         Select Case objPacket.OpCode
-            Case OpCodes.OPC_WR_SL_DATA
+            Case OpCodes.OPC_SL_RD_DATA
                 If (TypeOf objPacket Is PkComStatOps) Then
                     Dim dcs_slot_msg As PkComStatOps
 
                     dcs_slot_msg = objPacket
-                    ' Only a write of slot 127 ends the search. Any other packet leaves the
+                    ' Only a read reply of slot 127 ends the search. Any other packet leaves the
                     ' timeout and this handler in place.
                     If dcs_slot_msg.Slot = 127 Then
 
                         ' The timeout and this handler are removed before decoding. This stops the
-                        ' timeout message from appearing, and stops a later slot-127 write from
+                        ' timeout message from appearing, and stops a later slot-127 reply from
                         ' being decoded again.
                         myTimerDCS.Enabled = False
                         myTimerDCS.Stop()

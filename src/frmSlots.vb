@@ -262,7 +262,9 @@ Partial Public Class frmSlots
 #Region "Sleep Function for delay and Development"
     ' auskommentieren falls die funkktion in dieser Version nicht gebraucht wird
     ' nur dann kompiliert er die declaration des slpep funcktion
-    Private Shared Sub Sleep(ByVal dwMilliseconds As Integer) : System.Threading.Thread.Sleep(dwMilliseconds) : End Sub
+    Private Shared Sub Sleep(ByVal dwMilliseconds As Integer)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 #End Region
 
     ''' <summary>

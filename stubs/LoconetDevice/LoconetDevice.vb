@@ -137,7 +137,8 @@ Module LoconetDevice
             "  --ds64 LIST      DS64, --ds54 LIST DS54; LIST like 1,2,5-7" & vbLf &
             "  --fb LIST|all    switches that report feedback (SW_REP) on SW_REQ" & vbLf &
             "  --script FILE    lines to put on the bus at start (as typed lines)" & vbLf &
-            "stdin/script lines: hex bytes without checksum (count byte of long messages is set), 'sleep ms', # comment.")
+            "stdin/script lines: hex bytes without checksum (count byte of long messages is set), 'sleep ms', # comment;" & vbLf &
+            "the command station acts on them as on any throttle's message.")
     End Sub
 
     Function Numbers(v As String) As List(Of Integer)
@@ -205,12 +206,12 @@ Module LoconetDevice
         Return slots(s, 6) * 128 + slots(s, 1)
     End Function
 
-    Sub Received(p() As Byte)
+    ' heard: a typed line (another throttle on the bus): the station acts on it, nothing is echoed.
+    Sub Received(p() As Byte, Optional heard As Boolean = False)
         Dim x As Integer = 0
         For Each c As Byte In p : x = x Xor c : Next
         If x <> &HFF Then Dropped(p, p.Length, "bad checksum") : Return
-        Log("RX", p, "")
-        Put(p, "echo")
+        If Not heard Then Log("RX", p, "") : Put(p, "echo")
         Dim s As Integer = If(p.Length > 1, p(1), 0)
         Select Case p(0)
             Case &H81
@@ -320,11 +321,11 @@ Module LoconetDevice
     ' Module option switches: D0, byte 1 bits 6-5 = 11 (bit 4 write, bit 0 = bit 7 of board - 1),
     ' byte 2 = board - 1 (low 7 bits), byte 3 = family, byte 4 = (OpSw - 1) \ 8 in bits 6-4,
     ' (OpSw - 1) mod 8 in bits 3-1, bit 0 = value to write (1 closed). Byte 3 = 7F asks every
-    ' module for its family and model (autodetect).
+    ' module for its family and model (autodetect); the reply sets bit 3 of byte 1.
     Sub OpSw(p() As Byte)
         If p(3) = &H7F Then
             For Each b As Board In boards
-                If b.Fam <> 9 Then Send({&HD0, &H60 Or ((b.Adr - 1) >> 7 And 1), (b.Adr - 1) And 127, b.Fam, b.Model}, FamName(b.Fam) & " " & b.Adr & " model " & b.Model)
+                If b.Fam <> 9 Then Send({&HD0, &H68 Or ((b.Adr - 1) >> 7 And 1), (b.Adr - 1) And 127, b.Fam, b.Model}, FamName(b.Fam) & " " & b.Adr & " model " & b.Model)
             Next
             Return
         End If
@@ -375,18 +376,19 @@ Module LoconetDevice
                 Dim bd As Board = boards.Find(Function(x) x.Fam = 1 And x.Adr = n \ 16 + 1)
                 If bd IsNot Nothing Then bd.Ports(n Mod 16 + 1) = (m(2) And &H10) <> 0
             End If
-            Send(m, src)
+            Received(Send(m, src), True)
         End SyncLock
     End Sub
 
-    Sub Send(m() As Integer, note As String)
+    Function Send(m() As Integer, note As String) As Byte()
         Dim b(m.Length) As Byte, x As Integer = 0
         For k As Integer = 0 To m.Length - 1
             b(k) = CByte(m(k) And 255) : x = x Xor b(k)
         Next
         b(m.Length) = CByte(Not x And 255)
         Put(b, note)
-    End Sub
+        Return b
+    End Function
 
     Sub Put(b() As Byte, note As String)
         SyncLock lk

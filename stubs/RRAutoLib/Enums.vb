@@ -1,8 +1,9 @@
 ' Stand-in for the LocoNet library the program imports (RRAutoLib): the enumerations, written from
 ' the program's callers and the public LocoNet protocol (LocoNet Personal Edition 1.0).
 ' Where the program uses several names for one thing, they are aliases of one value. Enum.ToString
-' of an aliased value returns one of its names; the alias order inside each group is chosen so
-' that Mono returns the first name written in the comment of the group.
+' of an aliased value returns one of its names (Mono: a binary search over the values sorted by
+' value, equal values in declaration order); the order inside each group is chosen so that it
+' returns the name given in brackets in the group's comment.
 Option Strict Off
 Option Explicit On
 
@@ -20,16 +21,16 @@ Namespace RRAutoLib.Loconet
         OPC_GPOF = 3            ' 0x82
         OPC_BUSY = 4            ' 0x81
         ' 0xB9 (OPC_LINK_SLOTS)
-        LINK_SLOTS = 5
         OPC_LINK_SLOTS = 5
+        LINK_SLOTS = 5
         OpcSlotStatus2 = 6      ' no message
         ' 0xBC (OPC_SW_STATE)
-        OpcGetSwitchState = 7
         OPC_SW_STATE = 7
+        OpcGetSwitchState = 7
         OpcSwState = 7
         ' 0xBB (OPC_RQ_SL_DATA)
-        OPC_RQ_SL_DATA = 8
         OpcRqSlotData = 8
+        OPC_RQ_SL_DATA = 8
         REQ_SLOT_DATA = 8
         ' 0xBA (OPC_MOVE_SLOTS)
         OPC_MOVE_SLOTS = 9
@@ -37,11 +38,11 @@ Namespace RRAutoLib.Loconet
         OPC_SL_CANCEL = 10      ' no message
         OPC_PANEL_QUERY = 11    ' no message
         ' 0xB8 (OPC_UNLINK_SLOTS)
-        OPC_UNLINK_SLOTS = 12
         UNLINK_SLOTS = 12
+        OPC_UNLINK_SLOTS = 12
         ' 0xB5 (OPC_SLOT_STAT1)
-        OPC_SLOT_STAT1 = 13
         OpcSlotStatus1 = 13
+        OPC_SLOT_STAT1 = 13
         SLOT_STAT1 = 13
         ' 0xB4 (OPC_LONG_ACK)
         LONG_ACK = 14
@@ -49,13 +50,13 @@ Namespace RRAutoLib.Loconet
         OpcLongAck = 14
         OPC_LONG_ACK = 14
         ' 0xB2 (OPC_INPUT_REP)
-        OPC_INPUT_REP = 15
         OpcInput = 15
+        OPC_INPUT_REP = 15
         OpcInputReport = 15
         ' 0xB1 (OPC_SW_REP)
         OpcSwitchInput = 16
-        OpcSwRep = 16
         OPC_SW_REP = 16
+        OpcSwRep = 16
         OpcOutputReport = 16
         ' 0xB0 (OPC_SW_REQ)
         OPC_SW_REQ = 17
@@ -124,13 +125,13 @@ Namespace RRAutoLib.Loconet
     ''' <summary>The direction bit of a switch: 1 = closed, 0 = thrown. Output/Input are the two interrogate forms.</summary>
     Public Enum SwitchState
         ' 0 (Thrown)
-        Thrown = 0
         SwThrown = 0
         SwitchStateThrown = 0
         Input = 0
+        Thrown = 0
         ' 1 (Closed)
-        Closed = 1
         SwClosed = 1
+        Closed = 1
         SwitchStateCLOSED = 1
         Output = 1
     End Enum
@@ -138,11 +139,11 @@ Namespace RRAutoLib.Loconet
     ''' <summary>Slot activity, STAT1 bits D5-D4.</summary>
     Public Enum SlotActivity
         ' 0 (Free)
-        Free = 0
         SlotPurge = 0
+        Free = 0
         ' 1 (CommonConsisted)
-        CommonConsisted = 1
         common = 1
+        CommonConsisted = 1
         AddressNibbleOnly = 1
         ' 2 (idle)
         idle = 2
@@ -159,11 +160,14 @@ Namespace RRAutoLib.Loconet
         ' 1 (Sub_Consist): linked up to a top slot
         Sub_Consist = 1
         Slave = 1
+        [Sub] = 1
         ' 2 (Top_consist): linked down
         Top_consist = 2
         CS = 2
+        top = 2
         ' 3 (Mid_Consist): linked both ways
         Mid_Consist = 3
+        mid = 3
         Advanced = 4
     End Enum
 
@@ -190,13 +194,13 @@ Namespace RRAutoLib.Loconet
     Public Enum LongAckType
         NoFreeSlotsAvailable = 0
         Rejected = 1
-        ' 8 (Accepted, ACK1 = 0x7F)
+        ' 8: ACK1 = 0x7F
         Accepted_Command_Implemented_Reply = 8
         ShortPacketAccepted = 8
         AckedWriteSlotData = 8
         LongAck_0x6F = 8
         LongAck_0x00 = 8
-        ' 9 (other non-zero ACK1)
+        ' 9: any other non-zero ACK1
         Accepted_Command_Implemented_Blind = 9
         ShortPacketBusy = 9
         Write_Slot_Data = 9
@@ -210,12 +214,12 @@ Namespace RRAutoLib.Loconet
     ''' </summary>
     Public Enum MultiSenseType
         ' 0 (TurnoutMachine): transponder absent
-        TurnoutMachine = 0
         MsTranspondingAlt = 0
+        TurnoutMachine = 0
         ' 1 (TransponderMachine): transponder present
-        TransponderMachine = 1
         MsTransponding = 1
         TransponderEntry = 1
+        TransponderMachine = 1
         ' module option switch requests, family 0 PM, 1 BDL, 2 SE, 3 DS64
         PM42 = 4
         OPSW_Response = 5
