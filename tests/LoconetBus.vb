@@ -53,9 +53,12 @@ Public Class LoconetBus
         Assert.True(False, "not sent: " & hex & " (sent: " & BitConverter.ToString(received.ToArray()) & ")")
     End Sub
 
-    ''' <summary>Puts the hex bytes on the bus as they are (checksum included).</summary>
+    ''' <summary>Puts the hex bytes on the bus with their checksum added.</summary>
     Public Sub Send(ByVal hex As String)
-        Dim bytes As Byte() = Array.ConvertAll(hex.Split(" "c), Function(s) Convert.ToByte(s, 16))
+        Dim bytes As Byte() = Array.ConvertAll((hex & " FF").Split(" "c), Function(s) Convert.ToByte(s, 16))
+        For i As Integer = 0 To bytes.Length - 2
+            bytes(bytes.Length - 1) = bytes(bytes.Length - 1) Xor bytes(i)
+        Next
         device.Write(bytes, 0, bytes.Length)
         device.Flush()
     End Sub
@@ -67,6 +70,57 @@ Public Class LoconetBus
             Threading.Thread.Sleep(10)
         End While
     End Sub
+
+    Public ReadOnly Property LogFile() As String
+        Get
+            Return System.IO.Path.Combine(Folder, "loconet.log")
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Starts the main window on COM1 with logging on and alm.dat in this folder, answers its identification as a DCS100
+    ''' behind a LocoBuffer would, and returns it connected. The port settings are the ones named
+    ''' after the program's first command-line argument, as LoconetChecker_Load reads them.
+    ''' </summary>
+    Public Function StartMain() As LoconetChecker
+        Dim key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Loconet-Checker")
+        Dim arg As String = Environment.GetCommandLineArgs()(1)
+        key.SetValue("LocoNetComPort_" & arg, "COM1")
+        key.SetValue("LocoNetBaudRate_" & arg, "57600")
+        key.SetValue("LogLoconet", "True")
+        key.SetValue("LogLoconet_Filename", LogFile)
+        key.SetValue("StartupPath", Folder)
+        Dim main As New LoconetChecker()
+        main.Show()
+        key.DeleteValue("LocoNetComPort_" & arg)
+        key.DeleteValue("LogLoconet")
+        Identify()
+        Return main
+    End Function
+
+    ''' <summary>Answers the program's identification as a DCS100 behind a LocoBuffer would.</summary>
+    Public Sub Identify()
+        ' The slot 127 request goes out with its checksum; the interface echoes it.
+        Expect("BB 7F 00 3B")
+        Send("BB 7F 00")
+        ' Slot 127: option switches 3 thrown, 4 and 5 closed (byte 11 = 18h) name a DCS100.
+        Send("E7 0E 7F 00 00 00 00 07 00 00 00 18 00")
+        Expect("81 7E")
+        Send("81")
+        Send("E5 10 50 50 01 00 15 00 00 00 00 03 00 00 00")
+        Pump(1000)
+    End Sub
+
+    ''' <summary>The lines the program has logged so far.</summary>
+    Public Function LogLines() As String()
+        Using reader As New System.IO.StreamReader(New System.IO.FileStream(LogFile, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.ReadWrite))
+            Return reader.ReadToEnd().Split(New Char() {ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
+        End Using
+    End Function
+
+    Public Shared Function Child(Of T As Form)(ByVal main As LoconetChecker) As T
+        Return System.Linq.Enumerable.Single(System.Linq.Enumerable.OfType(Of T)(main.MdiChildren))
+    End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
         socat.Kill()

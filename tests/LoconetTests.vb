@@ -1,41 +1,60 @@
 ' The LocoNet connection as the main window joins it: connect at start, identify the command
-' station from slot 127 and the interface from its peer transfer, count and log the messages.
+' station from slot 127 and the interface from its peer transfer, count, log, send.
 Public Class LoconetTests
 
     <Fact>
     Public Sub ConnectsIdentifiesStationAndInterfaceAndLogs()
         Using bus As New LoconetBus()
-            Dim key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Loconet-Checker")
-            Dim logFile As String = System.IO.Path.Combine(bus.Folder, "loconet.log")
-            ' The program reads the port settings named after its first command-line argument.
-            Dim arg As String = Environment.GetCommandLineArgs()(1)
-            key.SetValue("LocoNetComPort_" & arg, "COM1")
-            key.SetValue("LocoNetBaudRate_" & arg, "57600")
-            key.SetValue("LogLoconet", "True")
-            key.SetValue("LogLoconet_Filename", logFile)
-            Dim main As New LoconetChecker()
-            Try
-                main.Show()
-                ' The slot 127 request goes out with its checksum; the interface echoes it.
-                bus.Expect("BB 7F 00 3B")
-                bus.Send("BB 7F 00 3B")
-                ' Slot 127: option switches 3 thrown, 4 and 5 closed (byte 11 = 18h) name a DCS100.
-                bus.Send("E7 0E 7F 00 00 00 00 07 00 00 00 18 00 76")
-                bus.Expect("81 7E")
-                bus.Send("81 7E")
-                bus.Send("E5 10 50 50 01 00 15 00 00 00 00 03 00 00 00 1D")
-                LoconetBus.Pump(1500)
-                Assert.Equal("Station: DCS100", main.StatusBar.Panels(4).Text)
-                Assert.Equal("Interface: LocoBuffer (1.53)", main.StatusBar.Panels(5).Text)
-                Assert.Equal("#Msg: 4", main.StatusBar.Panels(0).Text)
-            Finally
-                main.Close()
-                key.DeleteValue("LocoNetComPort_" & arg)
-                key.DeleteValue("LogLoconet")
-            End Try
-            Dim lines As String() = System.IO.File.ReadAllLines(logFile)
-            Assert.Contains(lines, Function(l) l.Contains(vbTab & "Local" & vbTab) And l.EndsWith("BB 7F 00 3B" & vbTab))
+            Dim before As Integer = CInt(LoconetChecker.LoconetMsgNr)
+            Dim main As LoconetChecker = bus.StartMain()
+            Assert.Equal("Station: DCS100", main.StatusBar.Panels(4).Text)
+            Assert.Equal("Interface: LocoBuffer (1.53)", main.StatusBar.Panels(5).Text)
+            Assert.Equal("#Msg: " & (before + 4), main.StatusBar.Panels(0).Text)
+            main.Close()
+            Dim lines As String() = bus.LogLines()
+            Assert.Contains(lines, Function(l) l.Contains(vbTab & "Local" & vbTab) And l.Contains("BB 7F 00 3B"))
             Assert.Contains(lines, Function(l) l.Contains(vbTab & "Remote" & vbTab) And l.Contains("E7 0E 7F"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SendMessageGoesOutAndThrottleMessagesAreNamed()
+        Using bus As New LoconetBus()
+            Dim main As LoconetChecker = bus.StartMain()
+            main.MenuItemSendLoconet.PerformClick()
+            Dim send As frmSendMessage = LoconetBus.Child(Of frmSendMessage)(main)
+            send.TextBoxMessage.Text = "B0 05 30"
+            send.ButtonSend.PerformClick()
+            bus.Expect("B0 05 30 7A")
+            bus.Send("B0 05 30")
+            ' A 10-byte and a 16-byte peer transfer from source 127.
+            bus.Send("E5 0A 7F 05 00 11 22 33 44")
+            bus.Send("E5 10 7F 03 00 00 0A 0B 0C 0D 00 01 02 03 04")
+            LoconetBus.Pump(500)
+            main.Close()
+            Dim lines As String() = bus.LogLines()
+            Assert.Contains(lines, Function(l) l.Contains("Throttle status") And l.Contains("E5 0A 7F"))
+            Assert.Contains(lines, Function(l) l.Contains("Throttle message") And l.Contains("E5 10 7F"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ALMdbEntriesNamePacketsAfterSaving()
+        Using bus As New LoconetBus()
+            Dim main As LoconetChecker = bus.StartMain()
+            main.MenuItemALMdb.PerformClick()
+            Dim alm As frmALMdb = LoconetBus.Child(Of frmALMdb)(main)
+            alm.ButtonAdd.PerformClick()
+            Dim row As Integer = alm.ALMGrid.Rows.Count - 1
+            alm.ALMGrid(row, 1) = "Switch-Solenoid"
+            alm.ALMGrid(row, 2) = "1"
+            alm.ALMGrid(row, 3) = 6
+            alm.ALMGrid(row, 4) = "Yard entry"
+            alm.ButtonSave.PerformClick()
+            bus.Send("B0 05 30")
+            LoconetBus.Pump(500)
+            main.Close()
+            Assert.Contains(bus.LogLines(), Function(l) l.Contains("B0 05 30 7A") And l.Contains("Yard entry"))
         End Using
     End Sub
 
