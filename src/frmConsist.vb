@@ -13,4 +13,8 @@ Public Class frmConsist
         LoksAvailable.Items.Add("Test")
         LoksAvailable.Items.Add("Test2")
     End Sub
+
+    Private Sub frmConsist_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
+        LoconetChecker.frmConsistActive = False
+    End Sub
 End Class

@@ -204,7 +204,7 @@ Partial Public Class frmSlots
         reg_key.SetValue("SlotDisplay", slotDisplay)
         reg_key.SetValue("SlotF0F8", slotF0F8)
         reg_key.SetValue("SlotF9F12", slotF9F12)
-        reg_key.SetValue("SlotAutorefresh", SlotAutorefresh)
+        reg_key.SetValue("SlotAutoRefresh", SlotAutorefresh)
         reg_key.SetValue("SlotZone", slotZone)
         reg_key.SetValue("SlotSpdStp", slotBoxSpdStp)
         ' Location and size are stored only in the normal state, so a maximized or minimized

@@ -201,7 +201,7 @@ Namespace Global.C1.Win.C1FlexGrid
 
         ''' <summary>
         ''' Column layout: "count,fixedCols,...,Columns:" then, tab-separated, "index{Key:Value;...}" with the
-        ''' keys Width, Name, Caption and AllowEditing (values may be in double quotes); other keys are ignored.
+        ''' keys Width, Name, Caption, AllowEditing and DataType (values may be in double quotes); other keys are ignored.
         ''' </summary>
         Public Property ColumnInfo As String
             Get
@@ -241,6 +241,7 @@ Namespace Global.C1.Win.C1FlexGrid
                             Case "Name" : col.Name = v
                             Case "Caption" : col.Caption = v
                             Case "AllowEditing" : col.AllowEditing = CBool(v)
+                            Case "DataType" : col.DataType = Type.GetType(v)
                         End Select
                     End While
                 Next
