@@ -1694,7 +1694,7 @@ Public Class LoconetChecker
     End Sub
 
     Private Sub MenuItemHistory_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemHistory.Click
-        System.Diagnostics.Process.Start("notepad.exe", StartupPath + "\release.txt")
+        System.Diagnostics.Process.Start("notepad.exe", """" + StartupPath + "\release.txt" + """")
     End Sub
 
     Private Sub MenuItemThrottleMessage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemThrottleMessage.Click
