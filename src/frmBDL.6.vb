@@ -14,15 +14,15 @@ Partial Public Class frmBDL
 
         Dim count_loop As Integer
         ' The key is created when missing so that the GetValue calls below never run on Nothing.
-        AppKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\\Loconet-Checker", True)
+        AppKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
         If AppKey Is Nothing Then
             AppKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
             AppKey = AppKey.CreateSubKey("Loconet-Checker")
         End If
-        BDLKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\\Loconet-Checker\\DS54", True)
+        BDLKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker\DS54", True)
         If BDLKey Is Nothing Then
             BDLKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
-            BDLKey = BDLKey.CreateSubKey("Loconet-Checker\\DS54")
+            BDLKey = BDLKey.CreateSubKey("Loconet-Checker\DS54")
         End If
         ' A value named Number_BDL marks the earlier layout. The whole tree is removed and
         ' recreated empty, so every value read below falls back to its default.
@@ -245,10 +245,10 @@ Partial Public Class frmBDL
             BDLSplitPos = CShort(AppKey.GetValue("BDLSplitPos"))
         End If
 
-        BDLKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\\Loconet-Checker\\BDL", True)
+        BDLKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker\BDL", True)
         If BDLKey Is Nothing Then
             BDLKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
-            BDLKey = BDLKey.CreateSubKey("Loconet-Checker\\BDL")
+            BDLKey = BDLKey.CreateSubKey("Loconet-Checker\BDL")
         End If
         If BDLKey.GetValue("DispCol0") <> "" Then
             DispCol0 = CShort(BDLKey.GetValue("DispCol0"))

@@ -60,9 +60,9 @@ Partial Public Class frmSlots
                     End If
                 Loop
                 ' The loop leaves j equal to number_of_almdata both when the last entry matched
-                ' and when nothing matched, so the last entry is compared again here.
+                ' and when nothing matched, so the last entry is compared again here, as a loco.
                 If j = number_of_almdata Then
-                    If almData(j).adr = slots_msg(slot_number, slot_counter).adr Then
+                    If almData(j).type = ALMType.LocoAdr And almData(j).adr = slots_msg(slot_number, slot_counter).adr Then
                         almFound = True
                         LocName = almData(j).description
                     End If

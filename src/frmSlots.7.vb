@@ -258,7 +258,7 @@ Partial Public Class frmSlots
                         Loop
 
                         If h = number_of_almdata Then
-                            If almData(h).adr = slots_msg(j, last_r).adr Then
+                            If almData(h).type = ALMType.LocoAdr And almData(h).adr = slots_msg(j, last_r).adr Then
                                 adr_ok = True
                                 alm = almData(h).description
                             End If

@@ -1,5 +1,5 @@
-' Test helper: a pseudo-terminal pair (socat) whose one end is ./COM1 in a fresh folder made the
-' current folder, so the program's LoconetService opens it; the test plays the device on the other end.
+' Test helper: a pseudo-terminal pair (socat) whose one end is ./COM1 (or the port name given) in a fresh
+' folder made the current folder, so the program opens it; the test plays the device on the other end.
 Public Class LoconetBus
     Implements IDisposable
 
@@ -8,11 +8,11 @@ Public Class LoconetBus
     Private ReadOnly device As System.IO.FileStream
     Private ReadOnly received As New System.Collections.Generic.List(Of Byte)
 
-    Public Sub New()
+    Public Sub New(Optional ByVal portName As String = "COM1")
         System.IO.Directory.CreateDirectory(Folder)
         Environment.CurrentDirectory = Folder
-        socat = System.Diagnostics.Process.Start("socat", "pty,raw,echo=0,link=COM1 pty,raw,echo=0,link=dev")
-        While Not (System.IO.File.Exists("COM1") And System.IO.File.Exists("dev"))
+        socat = System.Diagnostics.Process.Start("socat", "pty,raw,echo=0,link=" & portName & " pty,raw,echo=0,link=dev")
+        While Not (System.IO.File.Exists(portName) And System.IO.File.Exists("dev"))
             Threading.Thread.Sleep(20)
         End While
         device = New System.IO.FileStream("dev", System.IO.FileMode.Open, System.IO.FileAccess.ReadWrite)
@@ -59,6 +59,13 @@ Public Class LoconetBus
         For i As Integer = 0 To bytes.Length - 2
             bytes(bytes.Length - 1) = bytes(bytes.Length - 1) Xor bytes(i)
         Next
+        device.Write(bytes, 0, bytes.Length)
+        device.Flush()
+    End Sub
+
+    ''' <summary>Puts the text on the line as it is (ASCII), for a device that talks in text.</summary>
+    Public Sub SendText(ByVal text As String)
+        Dim bytes As Byte() = System.Text.Encoding.ASCII.GetBytes(text)
         device.Write(bytes, 0, bytes.Length)
         device.Flush()
     End Sub
