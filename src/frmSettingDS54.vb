@@ -56,9 +56,7 @@ Partial Public Class frmSettingDS54
     Private Sub frmSettingDS54_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim sk1 As RegistryKey = DS54Key()
         For i As Integer = 1 To 96
-            If sk1.GetValue("DS54_" & i) IsNot Nothing Then
-                Me.Controls("DS54_" & i).Text = CStr(sk1.GetValue("DS54_" & i))
-            End If
+            Me.Controls("DS54_" & i).Text = CStr(sk1.GetValue("DS54_" & i))
         Next
     End Sub
 
