@@ -1,6 +1,6 @@
-' Stand-in for the host programs the Help menu and About hand a file or address to (a text
-' editor, a document viewer, a web browser): it shows the file's text, or the address it was
-' given, in a plain window. The scripts in path/ put it in place of notepad.exe and xdg-open.
+' Stand-in for the text editor Help ▸ Version History hands release.txt to (notepad.exe): it
+' shows the file's text, or the name it was given, in a plain window. The script path/notepad.exe
+' puts it in place of notepad.exe.
 Imports System.Windows.Forms
 
 Public Class Viewer
