@@ -329,10 +329,10 @@ Partial Public Class frmBDL
                 ' The other half is already registered, so the entry becomes a full group and adds
                 ' the 8 inputs of this half.
                 Case LoconetChecker.sensor_type.DS64_2
-                    LoconetChecker.DS_Msg(LoconetChecker.Number_DS, 0, 1).board_type = LoconetChecker.sensor_type.DS64_1_2
+                    LoconetChecker.DS_Msg(count_loop, 0, 1).board_type = LoconetChecker.sensor_type.DS64_1_2
                     LoconetChecker.Unknown_Counter_Default += 8
                 Case Else
-                    LoconetChecker.DS_Msg(LoconetChecker.Number_DS, 0, 1).board_type = LoconetChecker.sensor_type.DS64_1
+                    LoconetChecker.DS_Msg(count_loop, 0, 1).board_type = LoconetChecker.sensor_type.DS64_1
                     LoconetChecker.Unknown_Counter_Default += 8
             End Select
         Else
@@ -346,10 +346,10 @@ Partial Public Class frmBDL
                 Case LoconetChecker.sensor_type.DS64_2
                     MessageBox.Show("Adresse ??? twice", "...", MessageBoxButtons.YesNo, MessageBoxIcon.Error)
                 Case LoconetChecker.sensor_type.DS64_1
-                    LoconetChecker.DS_Msg(LoconetChecker.Number_DS, 0, 1).board_type = LoconetChecker.sensor_type.DS64_1_2
+                    LoconetChecker.DS_Msg(count_loop, 0, 1).board_type = LoconetChecker.sensor_type.DS64_1_2
                     LoconetChecker.Unknown_Counter_Default += 8
                 Case Else
-                    LoconetChecker.DS_Msg(LoconetChecker.Number_DS, 0, 1).board_type = LoconetChecker.sensor_type.DS64_2
+                    LoconetChecker.DS_Msg(count_loop, 0, 1).board_type = LoconetChecker.sensor_type.DS64_2
                     LoconetChecker.Unknown_Counter_Default += 8
             End Select
         End If

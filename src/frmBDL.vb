@@ -92,7 +92,7 @@ Partial Public Class frmBDL
     ''' </summary>
     Private m_sctReqID As System.Guid = System.Guid.NewGuid
     ''' <summary>
-    ''' Win32 Sleep blocks the calling thread. Called from the UI thread, it freezes the window and
+    ''' Sleep blocks the calling thread. Called from the UI thread, it freezes the window and
     ''' its timer ticks for the whole wait.
     ''' </summary>
     Private Shared Sub Sleep(ByVal dwMilliseconds As Integer)

@@ -64,8 +64,8 @@ Partial Public Class frmSettingDS54
         LoconetChecker.frmSettingDS54Active = False
         Dim sk1 As RegistryKey = DS54Key()
         For i As Integer = 1 To 96
-            ' A box that is not a number is stored empty (= not used): frmBDL converts the values with CInt.
-            If IsNumeric(Me.Controls("DS54_" & i).Text) Then
+            ' A box that is not a switch number is stored empty (= not used): frmBDL converts the values with CInt.
+            If IsNumeric(Me.Controls("DS54_" & i).Text) AndAlso Val(Me.Controls("DS54_" & i).Text) > 0 Then
                 sk1.SetValue("DS54_" & i, Trim(Me.Controls("DS54_" & i).Text))
             Else
                 sk1.SetValue("DS54_" & i, "")

@@ -4,10 +4,6 @@ Imports System.Runtime.InteropServices
 Partial Public Class frmSettingsHW
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' These are used as plain indices: 21 and 34 index DCS_OPSW, and 14 indexes both DCS_OPSW and
-    ''' packet byte 14.
-    ''' </summary>
     'Gridflex colors
 
     'Handle selected cells in grid.

@@ -12,12 +12,6 @@ Partial Public Class frmSettingsHW
     Inherits System.Windows.Forms.Form
 
 #Region "Declarations"
-    ''' <summary>
-    ''' Count of easy-mode logic rows per PM board. It must match the number of ";"-terminated
-    ''' fields stored under each "PM_Logic&lt;number&gt;" registry value, or the compare parse
-    ''' fails.
-    ''' </summary>
-
 #End Region
 
 #Region "PM"

@@ -5,11 +5,6 @@ Partial Public Class frmSettingsHW
     Inherits System.Windows.Forms.Form
 
 #Region "Declarations"
-    ''' <summary>
-    ''' Switch and field counts per board. Stored strings must hold at least this many fields or
-    ''' parsing runs out of ";".
-    ''' </summary>
-
 #End Region
 
 #Region "DigibasisDefault DS64"

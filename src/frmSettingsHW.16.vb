@@ -5,15 +5,6 @@ Partial Public Class frmSettingsHW
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Each decoder has switches 1 to 21; 21 is also used directly as the index of the last switch
-    ''' (the B1/B2 message choice).
-    ''' </summary>
-    ''' <summary>
-    ''' 14 is used both as the logic index of the start-up combo and, for the priority combo, as
-    ''' switch index 14.
-    ''' </summary>
-
-    ''' <summary>
     ''' Styles cell (y, x) as reset to default and writes the matching switch states for logic entry
     ''' z. Grid column x belongs to decoder x - 1, because decoder n is shown in column n + 1.
     ''' </summary>

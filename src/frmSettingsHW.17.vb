@@ -3,10 +3,6 @@ Imports System.Windows.Forms
 Partial Public Class frmSettingsHW
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' This is the highest OPSW number walked per board before the route indexes are scanned.
-    ''' </summary>
-
     'All_Modules:true
     'DS64_Nr:unsichtbar!!! Array Adress of DS in Adress_DS
     'OPSW:Number of OPSW

@@ -1,11 +1,6 @@
 Partial Public Class frmSettingsHW
     Inherits Form
 
-    ''' <summary>
-    ''' These constants are also used as switch numbers into DCS_OPSW in dcs_opsw_update (21, 14 and
-    ''' 34), so changing one changes which switch that code reads.
-    ''' </summary>
-
 
     '-----------------------------------------------------------------------------
     '----------- update grid based on clicked dcs_cmd and dcs_logic OPSW  --------

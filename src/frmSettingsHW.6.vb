@@ -6,14 +6,6 @@ Imports Microsoft.Win32
 Partial Public Class frmSettingsHW
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' Highest option-switch number per detector board; RxPacketBDL stops scanning a board past
-    ''' this value.
-    ''' </summary>
-    ''' <summary>
-    ''' Opcode value that RxPacketBDL handles; every other received packet is ignored.
-    ''' </summary>
-
 
     ''' <summary>
     ''' Each board takes four fields in "CML", each ending in ";": number;type;dcc address;display.

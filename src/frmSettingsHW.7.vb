@@ -11,11 +11,6 @@ Partial Public Class frmSettingsHW
 
 #Region "Declarations"
 
-    ''' <summary>
-    ''' Highest DS64Idx index: 0 and 1 hold switch addresses, and 16 to 47 hold routes, four indices
-    ''' per route.
-    ''' </summary>
-
 #End Region
 
 #Region "DS64"

@@ -2,8 +2,6 @@ Imports C1.Win.C1FlexGrid
 Partial Public Class frmSettingsHW
     Inherits System.Windows.Forms.Form
 
-    ' grid constants 
-
     '  ds64 definitions
 
 #Region "DS64 Handlers"
