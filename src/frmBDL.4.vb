@@ -134,8 +134,10 @@ Partial Public Class frmBDL
                     DS_nr = Adr_DS(board_nr + consequent)
                     input_pair = objPkInputReport.DS54InputPair
                     ' Aux inputs take the even slot of their pair: pair 1 becomes 2, 2 becomes 4,
-                    ' 3 becomes 6, 4 becomes 8.
-                    If objPkInputReport.DS54InputType = Loconet.DS54InputType.InputPairAux Then
+                    ' 3 becomes 6, 4 becomes 8; switch inputs take the odd slot (1, 3, 5, 7).
+                    If objPkInputReport.DS54InputType = Loconet.DS54InputType.InputPairSwitch Then
+                        input_pair = 2 * input_pair - 1
+                    ElseIf objPkInputReport.DS54InputType = Loconet.DS54InputType.InputPairAux Then
                         Select Case input_pair
                             Case 1
                                 input_pair += 1

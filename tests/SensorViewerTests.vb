@@ -40,6 +40,25 @@ Public Class SensorViewerTests
     End Sub
 
     <Fact>
+    Public Sub DS54SwitchAndAuxInputsTakeTheirOwnPorts()
+        Dim ds54 = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Loconet-Checker\DS54")
+        ds54.SetValue("DS54_1", "17")
+        Using bus As New LoconetBus()
+            Dim main As LoconetChecker = Open(bus)
+            Dim bdl As frmBDL = LoconetBus.Child(Of frmBDL)(main)
+            ' Switches 17-24 (row 3): pair 2's switch input and pair 1's aux input.
+            bus.Send("B1 11 70")
+            bus.Send("B1 10 50")
+            LoconetBus.Pump(3500)
+            Assert.Equal("DS54_3", bdl.Grid(3, 0))
+            Assert.Equal("1", bdl.Grid(3, 3))
+            Assert.Equal("1", bdl.Grid(3, 2))
+            Close(main)
+        End Using
+        ds54.DeleteValue("DS54_1")
+    End Sub
+
+    <Fact>
     Public Sub TransponderInBlock6LandsInZone3()
         Using bus As New LoconetBus()
             Dim main As LoconetChecker = Open(bus)
