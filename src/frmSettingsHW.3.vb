@@ -99,7 +99,7 @@ Partial Public Class frmSettingsHW
                 ' The array index is the switch number, from 1 to 71. Index 0 is never written
                 ' here, and every case walks all 71 switches.
                 DCS_OPSW(1).def = True
-                DCS_OPSW(2).logic_number = DCS50jump
+                DCS_OPSW(1).logic_number = DCS50jump
                 DCS_OPSW(2).description = "Act as a booster"
                 DCS_OPSW(2).def = True
                 DCS_OPSW(2).logic_number = DCS50Command

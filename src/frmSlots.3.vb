@@ -122,7 +122,7 @@ Partial Public Class frmSlots
 		'ComboBoxSlotType
 		'
 		Me.ComboBoxSlotType.Enabled = False
-		Me.ComboBoxSlotType.Items.AddRange(New Object() {"Active", "Active + Idle", "All", "All incl. system", "System", "Free", "Idle", "Inactive", "Common", "InUse"})
+		Me.ComboBoxSlotType.Items.AddRange(New Object() {"Active", "Active + Idle", "All", "All incl. system", "System", "Free", "Idle", "InActive", "Common", "InUse"})
 		Me.ComboBoxSlotType.Location = New System.Drawing.Point(8, 24)
 		Me.ComboBoxSlotType.Name = "ComboBoxSlotType"
 		Me.ComboBoxSlotType.Size = New System.Drawing.Size(96, 21)

@@ -390,7 +390,7 @@ Partial Public Class frmSlots
     End Sub
     ''' <summary>
     ''' Locks the filter, sort, start/stop and function check boxes and clears interactive_update
-    ''' and refresh_all_slots before every slot is read again.
+    ''' and sets refresh_all_slots, so every row is rewritten once the slots are read again.
     ''' </summary>
     Private Sub ButtonRefreshSlots_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonRefreshSlots.Click
         ComboBoxSlotType.Enabled = False
@@ -403,7 +403,7 @@ Partial Public Class frmSlots
         CheckBoxF9F12.Enabled = False
         CheckBoxSpdStp.Enabled = True
         CheckBoxZone.Enabled = False
-        refresh_all_slots = False
+        refresh_all_slots = True
         Read_All_Slots()
 
     End Sub

@@ -16,17 +16,22 @@ Public Class SlotMonitorTests
         main.MenuItemSlots.PerformClick()
         bus.Expect("BB 7F 00 3B")
         bus.Send("E7 0E 7F 00 10 00 00 07 00 00 00 18 00")
+        AnswerSlotReads(bus, "33")
+        Return main
+    End Function
+
+    ''' <summary>Answers the reads of slots 0-23 and 120-127, slot 5 with the STAT1 given.</summary>
+    Private Sub AnswerSlotReads(ByVal bus As LoconetBus, ByVal stat5 As String)
         For Each slot As Integer In System.Linq.Enumerable.Concat(System.Linq.Enumerable.Range(0, 24), System.Linq.Enumerable.Range(120, 8))
             bus.Expect("BB " & slot.ToString("X2") & " 00 " & (&H44 Xor slot).ToString("X2"))
             Select Case slot
-                Case 5 : bus.Send("E7 0E 05 33 03 0A 00 07 00 00 00 00 00")
+                Case 5 : bus.Send("E7 0E 05 " & stat5 & " 03 0A 00 07 00 00 00 00 00")
                 Case 6 : bus.Send("E7 0E 06 33 05 00 00 07 00 00 00 00 00")
                 Case Else : bus.Send("E7 0E " & slot.ToString("X2") & " 03 00 00 00 07 00 00 00 00 00")
             End Select
         Next
         LoconetBus.Pump(500)
-        Return main
-    End Function
+    End Sub
 
     Private Function RowOfSlot(ByVal slot As Integer) As Integer
         Return LoconetChecker.frmSlotsMask.SlotGrid.FindRow(slot, 1, 0, False, True, False)
@@ -49,6 +54,24 @@ Public Class SlotMonitorTests
             LoconetBus.Pump(500)
             Assert.Equal(32, CInt(slots.SlotGrid(row, 4)))
             Assert.Equal(True, slots.SlotGrid(row, 7))
+            slots.Close()
+            main.Close()
+        End Using
+    End Sub
+
+    ' Refresh all Slots rewrites the rows from the new reads (slot 5 now linked up as a sub
+    ' member), and the list's Inactive entry shows the free slots without the in-use ones.
+    <Fact>
+    Public Sub RefreshRewritesRowsAndInactiveHidesSlotsInUse()
+        Using bus As New LoconetBus()
+            Dim main As LoconetChecker = OpenMonitor(bus)
+            Dim slots As frmSlots = LoconetChecker.frmSlotsMask
+            slots.ButtonRefreshSlots.PerformClick()
+            AnswerSlotReads(bus, "73")
+            Assert.Equal("Sub_Consist", slots.SlotGrid(RowOfSlot(5), 6).ToString())
+            slots.ComboBoxSlotType.SelectedIndex = 7
+            Assert.False(slots.SlotGrid.Rows(RowOfSlot(5)).Visible)
+            Assert.True(slots.SlotGrid.Rows(RowOfSlot(7)).Visible)
             slots.Close()
             main.Close()
         End Using
