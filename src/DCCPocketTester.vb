@@ -110,8 +110,9 @@ Public Class DCCPocketTester
             commkey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
             ' The key is created on first run so the reads below have somewhere to look.
             If (commkey Is Nothing) Then
-                commkey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
-                commkey = commkey.CreateSubKey("Loconet-Checker")
+                Dim softkey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
+                commkey = softkey.CreateSubKey("Loconet-Checker")
+                softkey.Close()
             End If
 
             ' GetValue returns Nothing for a missing value, and Nothing = "" is True in VB, so
@@ -167,6 +168,7 @@ Public Class DCCPocketTester
             ' Ticks every 4 s. With up to three retries, the tester has about 16 s to answer
             ' before "not found" is reported. SerialInput stops the timer when the version line
             ' arrives.
+            DCCRetry = 0
             myTimer_Connect.Interval = 4000
             myTimer_Connect.Enabled = True
             myTimer_Connect.Start()
@@ -771,7 +773,7 @@ PortNotAvailable:
 
                 Case "Accessry"
                     DCC_Msg.Opcode = DCCOpCode.Accessory
-                    If line.Length < 20 Then
+                    If line.Length < 44 Then
                         DCC_Msg.errReason = "Wrong data length for CMD Accessry"
                         DCC_Msg.Opcode = DCCOpCode.Corrupted
                         DCC_Msg.OpcodeTxt = "Corrupted"
@@ -802,7 +804,7 @@ PortNotAvailable:
                         Exit Sub
                     End If
 
-                    DCC_Msg.SwitchAct = Trim(line.Substring(44, 3))
+                    DCC_Msg.SwitchAct = Trim(line.Substring(44, Math.Min(3, line.Length - 44)))
 
                     Exit Sub
 
