@@ -472,8 +472,9 @@ Partial Public Class frmBDL
 
         ' The key is created on first close, when it does not exist yet.
         If RegKey Is Nothing Then
-            RegKey = Registry.CurrentUser.OpenSubKey("Software", True)
-            RegKey = RegKey.CreateSubKey("Loconet-Checker")
+            Dim SoftKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software", True)
+            RegKey = SoftKey.CreateSubKey("Loconet-Checker")
+            SoftKey.Close()
         End If
         'if we are maximized we dont save location informations we keep from the last normal state ( last resize)
 
@@ -510,12 +511,14 @@ Partial Public Class frmBDL
                 If Grid.Row > 0 And DS_Msg(grid_x, grid_y, 1).counter > 0 Then
                     frmMessagesMask = New frmMessages
                     frmMessagesMask.ShowDialog(Me)
+                    frmMessagesMask.Dispose()
                 End If
             Else
 
                 If Grid.Row > 0 And BDL16_Transp(grid_x, grid_y - 16, 1).msg_counter > 0 Then
                     frmMessagesMask = New frmMessages
                     frmMessagesMask.ShowDialog(Me)
+                    frmMessagesMask.Dispose()
                 End If
             End If
         End If
