@@ -46,11 +46,11 @@ Partial Public Class frmBDL
                 error_status = False
                 Number_Trans_Msg = int_counter
 
-                ' Fewer than 80 replies in the last cycle is an error. With CheckBoxStop ticked,
-                ' more than 80 is an error too, so only exactly 80 passes.
-                If int_counter < 80 Then error_status = True 'Expected messege
+                ' Fewer than 16 replies per BDL in the last cycle is an error. With CheckBoxStop ticked,
+                ' more than that is an error too, so only exactly 16 per BDL passes.
+                If int_counter < 16 * LoconetChecker.Number_BDL Then error_status = True 'Expected messege
                 If CheckBoxStop.Checked Then
-                    If int_counter > 80 Then 'Unepected message
+                    If int_counter > 16 * LoconetChecker.Number_BDL Then 'Unepected message
                         error_status = True
                     End If
                 End If
@@ -63,7 +63,6 @@ Partial Public Class frmBDL
                         Beep()
                     Next
 
-                    LoconetOverFloot = Not LoconetOverFloot 'timer for ms
                     myTimer_sendLoconet.Stop()
                     myTimer_sendLoconet.Enabled = False
                     MessageBox.Show("Error Interrogate", "Interrogate Messages", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -124,6 +123,8 @@ Partial Public Class frmBDL
 
         ' The rate must be from 1 to 1000 messages per second. A value outside that range is
         ' replaced by 1.
+        Dim rate As Double
+        If Not Double.TryParse(TextBoxMsg_sec.Text, rate) Then Exit Sub
         If CType(TextBoxMsg_sec.Text, Double) > 1000 Or CType(TextBoxMsg_sec.Text, Double) < 1 Then
             MessageBox.Show("Number of Messages/second must be between 1 and 1000", "Number of Messages/second", MessageBoxButtons.OK, MessageBoxIcon.Error)
             TextBoxMsg_sec.Text = 1
@@ -131,7 +132,9 @@ Partial Public Class frmBDL
 
         myTimer_sendLoconet.Stop()
         ' Interval in ms is 1000 divided by the rate. For example, 4 messages/s gives 250 ms.
-        myTimer_sendLoconet.Interval = 1000 / CType(TextBoxMsg_sec.Text, Double)
+        If Not LoconetChecker.IntMsg Then
+            myTimer_sendLoconet.Interval = 1000 / CType(TextBoxMsg_sec.Text, Double)
+        End If
         myTimer_sendLoconet.Start()
 
     End Sub
