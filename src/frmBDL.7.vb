@@ -37,8 +37,9 @@ Partial Public Class frmBDL
         Dim Key As RegistryKey
         Key = Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker\BDL", True)
         If Key Is Nothing Then
-            Key = Registry.CurrentUser.OpenSubKey("Software", True)
-            Key = Key.CreateSubKey("Loconet-Checker\BDL")
+            Dim Parent As RegistryKey = Registry.CurrentUser.OpenSubKey("Software", True)
+            Key = Parent.CreateSubKey("Loconet-Checker\BDL")
+            Parent.Close()
         End If
         Key.SetValue("DispCol0", DispCol0)
         Key.SetValue("DispCol1", DispCol1)
@@ -48,6 +49,7 @@ Partial Public Class frmBDL
         Key.SetValue("DispCol5", DispCol5)
         Key.SetValue("DispCol6", DispCol6)
         Key.SetValue("DispCol7", DispCol7)
+        Key.Close()
     End Sub
     ''' <summary>
     ''' The divider position is stored one level up, directly under Loconet-Checker, not under the
@@ -59,8 +61,9 @@ Partial Public Class frmBDL
         Dim Key As RegistryKey
         Key = Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
         If Key Is Nothing Then
-            Key = Registry.CurrentUser.OpenSubKey("Software", True)
-            Key = Key.CreateSubKey("Loconet-Checker")
+            Dim Parent As RegistryKey = Registry.CurrentUser.OpenSubKey("Software", True)
+            Key = Parent.CreateSubKey("Loconet-Checker")
+            Parent.Close()
         End If
         Key.SetValue("BDLSplitPos", BDLSplitPos)
     End Sub
