@@ -107,8 +107,8 @@ Public Class frmDS64Routes
     End Sub
 
     ''' <summary>
-    ''' This runs on Closed, so the form has already closed. A rejected route is not kept open: only
-    ''' RouteDataNew and the modified flags are rolled back.
+    ''' This runs on Closed, so the form has already closed. A rejected route is not kept open: it is
+    ''' checked before anything is written, and only RouteDataNew is rolled back.
     ''' </summary>
     Private Sub frmDS64Routes_Unload(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
         Dim tf As Boolean
@@ -129,6 +129,27 @@ Public Class frmDS64Routes
         ' the module.
         base_idx = (frmSettingsHW.RouteNr - 1) * 4 + 15 'calculate DS64 index position
         frmSettingsHW.RouteDataNew = ""
+
+        'Check all boxes before anything is written: no gaps, whole numbers 1 - 999 only
+        Dim boxes() As TextBox = {TextBox1, TextBox2, TextBox3, TextBox4, TextBox5, TextBox6, TextBox7, TextBox8}
+        Dim num As Integer
+        For i = 0 To 7
+            If boxes(i).Text <> "" Then
+                If tf Then
+                    System.Windows.Forms.MessageBox.Show("No empty addresses are allowed between switch addresses", "DS64 route setup", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    frmSettingsHW.RouteDataNew = frmSettingsHW.RouteData 'Routedata changes are canceled
+                    Exit Sub
+                End If
+                If Not Integer.TryParse(boxes(i).Text, num) OrElse num <= 0 OrElse num > 999 Then
+                    System.Windows.Forms.MessageBox.Show("Invalid switch adress! Valid range 1 - 999", "DS64 route setup", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    frmSettingsHW.RouteDataNew = frmSettingsHW.RouteData 'Routedata changes are canceled
+                    Exit Sub
+                End If
+            Else
+                tf = True
+            End If
+        Next
+        tf = False
 
         'Check if addresses are consecutive i.e. no empty address follows a valid address
         For i = 1 To 8
@@ -181,8 +202,7 @@ Public Class frmDS64Routes
 
                 If TB.Text <> "" Then 'Check if address textbox contains something
                     ' tf stays set once any box was empty, so a filled box after an empty one is a
-                    ' gap. Value and status fields already written earlier in this loop keep their
-                    ' new values; only the modified flags and RouteDataNew are reset.
+                    ' gap. The check before this loop has already turned such a route away.
                     If tf = True Then
                         System.Windows.Forms.MessageBox.Show("No empty addresses are allowed between switch addresses", "DS64 route setup", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         For addr = 16 To 47 'Reset modified to false
@@ -204,9 +224,8 @@ Public Class frmDS64Routes
                                 frmSettingsHW.DS64Idx(frmSettingsHW.RouteModule, addr_idx).modified = False 'Clear modified flag i.e. new would be same as original
                             End If
                         End If
-                        ' CInt throws on text that is not numeric. The TextChanged check only
-                        ' colours the box red and does not stop an out-of-range number such as
-                        ' 1500 reaching here.
+                        ' CInt throws on text that is not numeric. Text and range of every box
+                        ' are checked before this loop, so only 1 - 999 reaches here.
                         frmSettingsHW.DS64Idx(frmSettingsHW.RouteModule, addr_idx).value1 = CInt(TB.Text) ' update local memory copy
                         If (CS.Checked) Then 'update local memory copy
                             opsw = "c"
