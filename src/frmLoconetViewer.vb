@@ -52,6 +52,7 @@ Public Class frmLoconetViewer
         If sk1.GetValue("DispCol6") <> "" Then DispCol6 = sk1.GetValue("DispCol6")
         If sk1.GetValue("DispCol7") <> "" Then DispCol7 = sk1.GetValue("DispCol7")
         If sk1.GetValue("DispCol8") <> "" Then DispCol8 = sk1.GetValue("DispCol8")
+        sk1.Close()
 
         'set the title of columns
         ListViewer.AddItemTitles("Op Code;Description;Name;Parameters;BDL Adr;State;Raw Hex;Msg#;Time")
@@ -279,6 +280,7 @@ Public Class frmLoconetViewer
         sk1.SetValue("DispCol6", DispCol6)
         sk1.SetValue("DispCol7", DispCol7)
         sk1.SetValue("DispCol8", DispCol8)
+        sk1.Close()
     End Sub
 
     Private Sub MenuItemHold_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemHold.Click
