@@ -35,7 +35,7 @@ Public Class frmMessages
                     End If
                 Next i
                 ' After Next, i holds one past counter.
-                If i > 1000 Then
+                If i > 1001 Then
                     ListBox.Items.Add("More than " & 1000 & " messages!")
                 End If
 
@@ -64,7 +64,7 @@ Public Class frmMessages
                         End If
                     End If
                 Next i
-                If i > 1000 Then
+                If i > 1001 Then
                     ListBox.Items.Add("More than " & 1000 & " messages!")
                 End If
             End If
