@@ -178,7 +178,7 @@ Partial Class frmSettingDS54
         Me.DS54_96.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.DS54_96.Size = New System.Drawing.Size(49, 20)
         Me.DS54_96.TabIndex = 565
-        Me.DS54_96.Text = "285"
+        Me.DS54_96.Text = "381"
         Me.DS54_96.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'DS54_94
@@ -194,7 +194,7 @@ Partial Class frmSettingDS54
         Me.DS54_94.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.DS54_94.Size = New System.Drawing.Size(49, 20)
         Me.DS54_94.TabIndex = 563
-        Me.DS54_94.Text = "277"
+        Me.DS54_94.Text = "373"
         Me.DS54_94.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'DS54_92
@@ -210,7 +210,7 @@ Partial Class frmSettingDS54
         Me.DS54_92.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.DS54_92.Size = New System.Drawing.Size(49, 20)
         Me.DS54_92.TabIndex = 561
-        Me.DS54_92.Text = "269"
+        Me.DS54_92.Text = "365"
         Me.DS54_92.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'DS54_90
@@ -226,7 +226,7 @@ Partial Class frmSettingDS54
         Me.DS54_90.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.DS54_90.Size = New System.Drawing.Size(49, 20)
         Me.DS54_90.TabIndex = 559
-        Me.DS54_90.Text = "261"
+        Me.DS54_90.Text = "357"
         Me.DS54_90.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'DS54_88
@@ -242,7 +242,7 @@ Partial Class frmSettingDS54
         Me.DS54_88.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.DS54_88.Size = New System.Drawing.Size(49, 20)
         Me.DS54_88.TabIndex = 557
-        Me.DS54_88.Text = "253"
+        Me.DS54_88.Text = "349"
         Me.DS54_88.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'DS54_86
@@ -258,7 +258,7 @@ Partial Class frmSettingDS54
         Me.DS54_86.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.DS54_86.Size = New System.Drawing.Size(49, 20)
         Me.DS54_86.TabIndex = 555
-        Me.DS54_86.Text = "245"
+        Me.DS54_86.Text = "341"
         Me.DS54_86.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'DS54_84
@@ -274,7 +274,7 @@ Partial Class frmSettingDS54
         Me.DS54_84.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.DS54_84.Size = New System.Drawing.Size(49, 20)
         Me.DS54_84.TabIndex = 553
-        Me.DS54_84.Text = "237"
+        Me.DS54_84.Text = "333"
         Me.DS54_84.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'DS54_82
@@ -290,7 +290,7 @@ Partial Class frmSettingDS54
         Me.DS54_82.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.DS54_82.Size = New System.Drawing.Size(49, 20)
         Me.DS54_82.TabIndex = 551
-        Me.DS54_82.Text = "229"
+        Me.DS54_82.Text = "325"
         Me.DS54_82.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'DS54_80
@@ -306,7 +306,7 @@ Partial Class frmSettingDS54
         Me.DS54_80.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.DS54_80.Size = New System.Drawing.Size(49, 20)
         Me.DS54_80.TabIndex = 549
-        Me.DS54_80.Text = "221"
+        Me.DS54_80.Text = "317"
         Me.DS54_80.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'DS54_78
@@ -322,7 +322,7 @@ Partial Class frmSettingDS54
         Me.DS54_78.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.DS54_78.Size = New System.Drawing.Size(49, 20)
         Me.DS54_78.TabIndex = 547
-        Me.DS54_78.Text = "213"
+        Me.DS54_78.Text = "309"
         Me.DS54_78.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'DS54_76
@@ -338,7 +338,7 @@ Partial Class frmSettingDS54
         Me.DS54_76.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.DS54_76.Size = New System.Drawing.Size(49, 20)
         Me.DS54_76.TabIndex = 545
-        Me.DS54_76.Text = "205"
+        Me.DS54_76.Text = "301"
         Me.DS54_76.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'DS54_74
@@ -354,7 +354,7 @@ Partial Class frmSettingDS54
         Me.DS54_74.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.DS54_74.Size = New System.Drawing.Size(49, 20)
         Me.DS54_74.TabIndex = 543
-        Me.DS54_74.Text = "197"
+        Me.DS54_74.Text = "293"
         Me.DS54_74.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'DS54_95
@@ -370,7 +370,7 @@ Partial Class frmSettingDS54
         Me.DS54_95.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.DS54_95.Size = New System.Drawing.Size(49, 20)
         Me.DS54_95.TabIndex = 564
-        Me.DS54_95.Text = "281"
+        Me.DS54_95.Text = "377"
         Me.DS54_95.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'DS54_93
@@ -386,7 +386,7 @@ Partial Class frmSettingDS54
         Me.DS54_93.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.DS54_93.Size = New System.Drawing.Size(49, 20)
         Me.DS54_93.TabIndex = 562
-        Me.DS54_93.Text = "273"
+        Me.DS54_93.Text = "369"
         Me.DS54_93.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'DS54_91
@@ -402,7 +402,7 @@ Partial Class frmSettingDS54
         Me.DS54_91.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.DS54_91.Size = New System.Drawing.Size(49, 20)
         Me.DS54_91.TabIndex = 560
-        Me.DS54_91.Text = "265"
+        Me.DS54_91.Text = "361"
         Me.DS54_91.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'DS54_89
@@ -418,7 +418,7 @@ Partial Class frmSettingDS54
         Me.DS54_89.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.DS54_89.Size = New System.Drawing.Size(49, 20)
         Me.DS54_89.TabIndex = 558
-        Me.DS54_89.Text = "257"
+        Me.DS54_89.Text = "353"
         Me.DS54_89.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'DS54_87
@@ -434,7 +434,7 @@ Partial Class frmSettingDS54
         Me.DS54_87.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.DS54_87.Size = New System.Drawing.Size(49, 20)
         Me.DS54_87.TabIndex = 556
-        Me.DS54_87.Text = "249"
+        Me.DS54_87.Text = "345"
         Me.DS54_87.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'DS54_85
@@ -450,7 +450,7 @@ Partial Class frmSettingDS54
         Me.DS54_85.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.DS54_85.Size = New System.Drawing.Size(49, 20)
         Me.DS54_85.TabIndex = 554
-        Me.DS54_85.Text = "241"
+        Me.DS54_85.Text = "337"
         Me.DS54_85.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'DS54_83
@@ -466,7 +466,7 @@ Partial Class frmSettingDS54
         Me.DS54_83.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.DS54_83.Size = New System.Drawing.Size(49, 20)
         Me.DS54_83.TabIndex = 552
-        Me.DS54_83.Text = "233"
+        Me.DS54_83.Text = "329"
         Me.DS54_83.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'DS54_81
@@ -482,7 +482,7 @@ Partial Class frmSettingDS54
         Me.DS54_81.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.DS54_81.Size = New System.Drawing.Size(49, 20)
         Me.DS54_81.TabIndex = 550
-        Me.DS54_81.Text = "225"
+        Me.DS54_81.Text = "321"
         Me.DS54_81.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'DS54_79
@@ -498,7 +498,7 @@ Partial Class frmSettingDS54
         Me.DS54_79.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.DS54_79.Size = New System.Drawing.Size(49, 20)
         Me.DS54_79.TabIndex = 548
-        Me.DS54_79.Text = "217"
+        Me.DS54_79.Text = "313"
         Me.DS54_79.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'DS54_77
@@ -514,7 +514,7 @@ Partial Class frmSettingDS54
         Me.DS54_77.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.DS54_77.Size = New System.Drawing.Size(49, 20)
         Me.DS54_77.TabIndex = 546
-        Me.DS54_77.Text = "209"
+        Me.DS54_77.Text = "305"
         Me.DS54_77.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'DS54_75
@@ -530,7 +530,7 @@ Partial Class frmSettingDS54
         Me.DS54_75.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.DS54_75.Size = New System.Drawing.Size(49, 20)
         Me.DS54_75.TabIndex = 544
-        Me.DS54_75.Text = "201"
+        Me.DS54_75.Text = "297"
         Me.DS54_75.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'DS54_73
@@ -546,7 +546,7 @@ Partial Class frmSettingDS54
         Me.DS54_73.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.DS54_73.Size = New System.Drawing.Size(49, 20)
         Me.DS54_73.TabIndex = 542
-        Me.DS54_73.Text = "193"
+        Me.DS54_73.Text = "289"
         Me.DS54_73.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'Label2
