@@ -62,6 +62,7 @@ Partial Public Class frmSettingsHW
                 If n = DCS100Command And cmd_type = ("DCS100") Or n = DCS50Command And cmd_type = ("DCS50") Then
                     cr_changed.Style = cs_DCSBoosterChanged
                     DCS_OPSW(2).modified = True
+                    DCS_OPSW(3).modified = True
                     Dim ctxt As String = DCS_grid(row, col)
                     ' The cell text must match an option string exactly. Any other text changes no
                     ' state, but switch 2 is still marked modified.
@@ -115,7 +116,7 @@ Partial Public Class frmSettingsHW
 
                 If n = DCS100Extended And cmd_type = ("DCS100") Or n = DCS50Extended And cmd_type = ("DCS50") Then
                     cr_changed.Style = cs_DCSShortChanged
-                    DCS_OPSW(17).modified = True
+                    DCS_OPSW(18).modified = True
                     Dim ctxt As String = DCS_grid(row, col)
                     If ctxt = "1/8 second" Then
                         DCS_OPSW(18).state = opsw_state.thrown
