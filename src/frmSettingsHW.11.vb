@@ -131,6 +131,8 @@ Partial Public Class frmSettingsHW
             cml_boards_tmp_sort(i).b10 = cml_boards_tmp(var_buffer_i16_2).b10
             cml_boards_tmp_sort(i).b13 = cml_boards_tmp(var_buffer_i16_2).b13
             cml_boards_tmp_sort(i).b14 = cml_boards_tmp(var_buffer_i16_2).b14
+            cml_boards_tmp_sort(i).sensoradr = cml_boards_tmp(var_buffer_i16_2).sensoradr
+            cml_boards_tmp_sort(i).dccadr = cml_boards_tmp(var_buffer_i16_2).dccadr
             cml_boards_tmp(var_buffer_i16_2).number = cml_boards_tmp(i).number
             cml_boards_tmp(var_buffer_i16_2).cml_type = cml_boards_tmp(i).cml_type
             cml_boards_tmp(var_buffer_i16_2).description = cml_boards_tmp(i).description
@@ -139,6 +141,8 @@ Partial Public Class frmSettingsHW
             cml_boards_tmp(var_buffer_i16_2).b10 = cml_boards_tmp(i).b10
             cml_boards_tmp(var_buffer_i16_2).b13 = cml_boards_tmp(i).b13
             cml_boards_tmp(var_buffer_i16_2).b14 = cml_boards_tmp(i).b14
+            cml_boards_tmp(var_buffer_i16_2).sensoradr = cml_boards_tmp(i).sensoradr
+            cml_boards_tmp(var_buffer_i16_2).dccadr = cml_boards_tmp(i).dccadr
         Next
 
         ' Same selection sort for LocoIO boards, keyed on adr instead of number. sub_adr travels
