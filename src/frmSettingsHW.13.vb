@@ -37,6 +37,7 @@ Partial Public Class frmSettingsHW
             Next Y
             MessageBox.Show("BDL-OPSW successfully saved", "Save BDL-OPSW", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
+        regKey.Close()
     End Sub
 
     Private Sub Buttonds64SaveDefault_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonDS64SaveDefault.Click
@@ -119,6 +120,13 @@ Partial Public Class frmSettingsHW
             BDL_grid.Redraw = False
             For Y = 1 To Number_of_BDL 'loop for every board
                 val = regKey.GetValue("BDL" & bdl_boards(Y).number)
+                If val Is Nothing Then
+                    For X = 1 To ConstNumberOPSWBDL
+                        BDL_OPSW_default(Y, X).state = BDL_OPSW(Y, X).state
+                        BDL_OPSW_default(Y, X).modified = False
+                    Next X
+                    Continue For
+                End If
                 For X = 1 To ConstNumberOPSWBDL 'loop for every opsw
                     ' Each pass takes the text before the first ';'. The last field is not
                     ' trimmed, because nothing follows it.
@@ -186,6 +194,10 @@ Partial Public Class frmSettingsHW
                 Y = 1
                 If X < 60 Then
                     X += 1
+                Else
+                    RemoveHandler LoconetChecker.LoconetAPI.RxPacketOnSyncThread, AddressOf RxPacketBDL
+                    RemoveHandler myTimerAckBDL.Tick, AddressOf TimerEventAckBDL
+                    Exit Sub
                 End If
             End If
         Loop
@@ -553,6 +565,10 @@ trash1:
                 Y = 1
                 If X < 40 Then
                     X += 1
+                Else
+                    RemoveHandler LoconetChecker.LoconetAPI.RxPacketOnSyncThread, AddressOf RxPacketPM
+                    RemoveHandler myTimerAckPM.Tick, AddressOf TimerEventAckPM
+                    Exit Sub
                 End If
             End If
         Loop
