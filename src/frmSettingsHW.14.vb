@@ -89,6 +89,14 @@ Partial Public Class frmSettingsHW
                 PM_Grid.Redraw = False
                 For BoardCounter = 1 To Number_of_PM
                     Value = rk.GetValue("PM" & pm_boards(BoardCounter).number)
+                    ' A board added after the defaults were saved keeps its own states as defaults.
+                    If Value = "" Then
+                        For Querycounter = 1 To 30
+                            PM_OPSW_default(BoardCounter, Querycounter).state = PM_OPSW(BoardCounter, Querycounter).state
+                            PM_OPSW_default(BoardCounter, Querycounter).modified = False
+                        Next
+                        Continue For
+                    End If
                     For Querycounter = 1 To 30
                         Position = Value.IndexOf(";")
                         WildValue = Value.Remove(Position, Value.Length - Position)
@@ -131,6 +139,7 @@ Partial Public Class frmSettingsHW
         End If
 Finish:
         PM_Grid.Redraw = True
+        If rk IsNot Nothing Then rk.Close()
     End Sub
 
 #End Region
@@ -496,6 +505,14 @@ Finish:
                 SE_Grid.Redraw = False
                 For BoardCounter = 1 To Number_of_SE
                     Value = rk.GetValue("SE" & se_boards(BoardCounter).number)
+                    ' A board added after the defaults were saved keeps its own states as defaults.
+                    If Value = "" Then
+                        For Querycounter = 1 To 30
+                            SE_OPSW_default(BoardCounter, Querycounter).state = SE_OPSW(BoardCounter, Querycounter).state
+                            SE_OPSW_default(BoardCounter, Querycounter).modified = False
+                        Next
+                        Continue For
+                    End If
                     For Querycounter = 1 To 30
                         Position = Value.IndexOf(";")
                         WildValue = Value.Remove(Position, Value.Length - Position)
@@ -534,6 +551,7 @@ Finish:
         End If
 Finish:
         SE_Grid.Redraw = True
+        If rk IsNot Nothing Then rk.Close()
     End Sub
 
 #End Region
