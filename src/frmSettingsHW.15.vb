@@ -123,6 +123,7 @@ Partial Public Class frmSettingsHW
 ExitCompare:
         ' Redraw is set again in case of exit.
         DS64_Grid.Redraw = True
+        If ks IsNot Nothing Then ks.Close()
     End Sub
     Private Sub ButtonPMSetDefault_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonPMSetDefault.Click
         ' for being used in the change_OPSW, else the registry will be set wrong!
@@ -224,6 +225,7 @@ ExitCompare:
             End If
             MessageBox.Show("SE-OPSW successfully saved", "Save SE-OPSW", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
+        ks.Close()
     End Sub
 #End Region
 #Region "Booster"
@@ -306,6 +308,7 @@ ExitCompare:
             If z = DCS100Extended And cmd_type = "DCS100" Or z = DCS50Extended And cmd_type = "DCS50" Then
                 cr_default.Style = cs_DCSShortDefault
                 DCS_OPSW_default(17).modified = True
+                DCS_OPSW_default(18).modified = True
                 value = DCS_grid.Item(y, x)
                 If value = "1/8 second" Then
                     DCS_OPSW_default(18).state = opsw_state.thrown
