@@ -173,7 +173,7 @@ Partial Class frmSettingsHW
         Me.DCS_grid.Rows.Count = 1
         Me.DCS_grid.Rows.DefaultSize = 17
         Me.DCS_grid.SelectionMode = C1.Win.C1FlexGrid.SelectionModeEnum.Cell
-        Me.DCS_grid.Size = New System.Drawing.Size(1224, 534)
+        Me.DCS_grid.Size = New System.Drawing.Size(976, 534)
         Me.DCS_grid.StyleInfo = resources.GetString("DCS_grid.StyleInfo")
         Me.DCS_grid.TabIndex = 247
         '
