@@ -326,8 +326,9 @@ Partial Public Class frmSettingsHW
             ' run.
             reg = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
             If reg Is Nothing Then
-                reg = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
-                reg = reg.CreateSubKey("Loconet-Checker")
+                Dim regParent As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
+                reg = regParent.CreateSubKey("Loconet-Checker")
+                regParent.Close()
             End If
 
             Number_of_PM = reg.GetValue("PMNumber")
@@ -407,8 +408,9 @@ Partial Public Class frmSettingsHW
             Dim reg As Microsoft.Win32.RegistryKey
             reg = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
             If reg Is Nothing Then
-                reg = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
-                reg = reg.CreateSubKey("Loconet-Checker")
+                Dim regParent As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
+                reg = regParent.CreateSubKey("Loconet-Checker")
+                regParent.Close()
             End If
 
             Number_of_DS64 = reg.GetValue("DS64Number")
