@@ -21,8 +21,9 @@ Partial Public Class frmSettingsHW
         ' converts to 0, and then no board is read.
         regSubKey = Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
         If regSubKey Is Nothing Then
-            regSubKey = Registry.CurrentUser.OpenSubKey("Software", True)
-            regSubKey = regSubKey.CreateSubKey("Loconet-Checker")
+            Using regParent As RegistryKey = Registry.CurrentUser.OpenSubKey("Software", True)
+                regSubKey = regParent.CreateSubKey("Loconet-Checker")
+            End Using
         End If
 
         Number_of_CML = regSubKey.GetValue("CMLNumber")
@@ -82,8 +83,9 @@ Partial Public Class frmSettingsHW
         Dim regSubKey As RegistryKey
         regSubKey = Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
         If regSubKey Is Nothing Then
-            regSubKey = Registry.CurrentUser.OpenSubKey("Software", True)
-            regSubKey = regSubKey.CreateSubKey("Loconet-Checker")
+            Using regParent As RegistryKey = Registry.CurrentUser.OpenSubKey("Software", True)
+                regSubKey = regParent.CreateSubKey("Loconet-Checker")
+            End Using
         End If
 
         Number_of_LocoIO = regSubKey.GetValue("LocoIONumber")
@@ -122,8 +124,9 @@ Partial Public Class frmSettingsHW
         If SEfirst_run_settings Then
             regSubKey = Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
             If regSubKey Is Nothing Then
-                regSubKey = Registry.CurrentUser.OpenSubKey("Software", True)
-                regSubKey = regSubKey.CreateSubKey("Loconet-Checker")
+                Using regParent As RegistryKey = Registry.CurrentUser.OpenSubKey("Software", True)
+                    regSubKey = regParent.CreateSubKey("Loconet-Checker")
+                End Using
             End If
 
             Number_of_SE = regSubKey.GetValue("SENumber")
@@ -185,8 +188,9 @@ Partial Public Class frmSettingsHW
         If BDLfirst_run_settings Then
             regSubKey = Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
             If regSubKey Is Nothing Then
-                regSubKey = Registry.CurrentUser.OpenSubKey("Software", True)
-                regSubKey = regSubKey.CreateSubKey("Loconet-Checker")
+                Using regParent As RegistryKey = Registry.CurrentUser.OpenSubKey("Software", True)
+                    regSubKey = regParent.CreateSubKey("Loconet-Checker")
+                End Using
             End If
 
             Number_of_BDL = regSubKey.GetValue("BDLNumber")
@@ -237,8 +241,9 @@ Partial Public Class frmSettingsHW
             frmCommandStationActive = False
             regSubKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
             If regSubKey Is Nothing Then
-                regSubKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
-                regSubKey = regSubKey.CreateSubKey("Loconet-Checker")
+                Using regParent As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
+                    regSubKey = regParent.CreateSubKey("Loconet-Checker")
+                End Using
             End If
             ' Bounds are saved only in the Normal state, so a maximized or minimized size never
             ' replaces the restore bounds. The state itself is always saved.
@@ -253,8 +258,9 @@ Partial Public Class frmSettingsHW
             frmSettingsHWActive = False
             regSubKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
             If regSubKey Is Nothing Then
-                regSubKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
-                regSubKey = regSubKey.CreateSubKey("Loconet-Checker")
+                Using regParent As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
+                    regSubKey = regParent.CreateSubKey("Loconet-Checker")
+                End Using
             End If
             If frmSettingsHWMask.WindowState = FormWindowState.Normal Then
                 regSubKey.SetValue("frmSettingsHWLocationX", frmSettingsHWMask.Location.X)
