@@ -330,16 +330,33 @@ Partial Public Class frmSettingsHW
                                 result_hs_b = False
                                 ' With All_Modules set, the scan moves to later boards, up to
                                 ' array position 60. Otherwise it stops at the end of this board.
-                                While DS64_OPSW(j, k).modified = False And result_hs_b = False
+                                While DS64_OPSW(j, k).modified = False And result_hs_b = False And DS64Mode = False
                                     If k < ConstNumberOPSWDS64 Then
                                         k = k + 1
                                     Else
                                         If Pending_OPSW_DS64.All_Modules Then
-                                            k = 1
-                                            If j < 60 Then
-                                                j = j + 1
-                                            Else
-                                                result_hs_b = True
+                                            i = 0
+                                            While i <= ConstNumberDS64Index And DS64Mode = False
+                                                If DS64Idx(j, i).modified Then
+                                                    DS64Mode = True
+                                                    DS64Index = i
+                                                    Select Case DS64Index
+                                                        Case Is >= 16
+                                                            bcd_hs1 = Fix((DS64Index - 16) / 4)
+                                                            DS64Route = bcd_hs1 + 1
+                                                            DS64RouteSwitch = (DS64Index - 16 - bcd_hs1 * 4 + 1) * 2 - 1
+                                                    End Select
+                                                Else
+                                                    i = i + 1
+                                                End If
+                                            End While
+                                            If DS64Mode = False Then
+                                                k = 1
+                                                If j < 60 Then
+                                                    j = j + 1
+                                                Else
+                                                    result_hs_b = True
+                                                End If
                                             End If
                                         Else
                                             result_hs_b = True
@@ -411,7 +428,7 @@ Partial Public Class frmSettingsHW
                             End If
                             DS64_Grid.Select(1, Adr_DS(Pending_OPSW_DS64.DS64_Nr) + 1, True)
                         ElseIf i <= ConstNumberDS64Index Then
-                            If DS64Idx(Adr_DS(Pending_OPSW_DS64.DS64_Nr), i).modified Then
+                            If DS64Idx(j, i).modified Then
                                 found = True
                                 DS64Mode = True
                                 DS64Index = i
@@ -472,6 +489,7 @@ Partial Public Class frmSettingsHW
                         ' index run.
                         If DS64Initialized = False Then
                             DS64SaveBoardNumber = j
+                            Pending_OPSW_DS64.DS64_Nr = ds64_boards(j).number
                             DS64SaveOPSWNumber = k
                             DS64Initialized = True
                             DS64Setting = True
