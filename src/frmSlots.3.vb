@@ -108,7 +108,7 @@ Partial Public Class frmSlots
 		Me.SlotGrid.AllowEditing = False
 		Me.SlotGrid.AllowSorting = C1.Win.C1FlexGrid.AllowSortingEnum.None
 		Me.SlotGrid.ColumnInfo = resources.GetString("SlotGrid.ColumnInfo")
-		Me.SlotGrid.ContextMenuStrip = Me.ContextMenuStrip
+		Me.SlotGrid.ContextMenuStrip = Me.ContextMenuStrip1
 		Me.SlotGrid.Cursor = System.Windows.Forms.Cursors.Default
 		Me.SlotGrid.Dock = System.Windows.Forms.DockStyle.Fill
 		Me.SlotGrid.KeyActionEnter = C1.Win.C1FlexGrid.KeyActionEnum.None
