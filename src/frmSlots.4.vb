@@ -187,6 +187,9 @@ Partial Public Class frmSlots
     Private Sub frmSlots_Unload(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Closed
 
         myTimer_Refresh.Stop()
+        myTimerDCS.Stop()
+        RemoveHandler myTimerDCS.Tick, AddressOf TimerEventDCS
+        RemoveHandler LoconetAPI.RxPacketOnSyncThread, AddressOf RxPacketDCSSlot
         slot_monitor = False
         frmSlotsActive = False
         RemoveHandler myTimer_SlotMsg.Tick, AddressOf TimerEventProcessor_SlotMsg
@@ -197,8 +200,9 @@ Partial Public Class frmSlots
         ' below are always written.
         reg_key = Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
         If reg_key Is Nothing Then
-            reg_key = Registry.CurrentUser.OpenSubKey("Software", True)
-            reg_key = reg_key.CreateSubKey("Loconet-Checker")
+            Dim sw_key As RegistryKey = Registry.CurrentUser.OpenSubKey("Software", True)
+            reg_key = sw_key.CreateSubKey("Loconet-Checker")
+            sw_key.Close()
         End If
         reg_key.SetValue("SlotSort", slotSort)
         reg_key.SetValue("SlotDisplay", slotDisplay)
@@ -316,9 +320,8 @@ Partial Public Class frmSlots
                 If slots_msg(one_slot, slots_msg(one_slot, 0).counter).status = SlotActivity.InUse Then
                     slots_msg(one_slot, 0).over_0 = True
                     msg_time = DateTime.Now.Subtract(slots_msg(one_slot, slots_msg(one_slot, 0).counter).time_slot_refresh)
-                    ' Hours of the span are not added, so the value is minutes and seconds only: 2
-                    ' min 5 s gives 125.
-                    sec_since_start = msg_time.Minutes * 60 + msg_time.Seconds
+                    ' The value is the whole span in seconds: 2 min 5 s gives 125.
+                    sec_since_start = CInt(Math.Floor(msg_time.TotalSeconds))
                     SlotGrid(slot_col(one_slot), 23) = sec_since_start
 
                     ' Age bands: under 60 s white, 60 to 179 s orange, 180 s up to purge_time
