@@ -211,7 +211,6 @@ Partial Public Class frmSlots
                         Else
                             ButtonStart.Enabled = True
                         End If
-                        ButtonStart.Enabled = True
                         CheckBoxF0F8.Enabled = True
                         CheckBoxF9F12.Enabled = True
                         CheckBoxSpdStp.Enabled = True
@@ -481,8 +480,8 @@ Partial Public Class frmSlots
 
         Case OpCodes.LOCO_SND
             If debug Then functions.log_message("Slot message LOCO_SND received")
-            ' This packet does not set slot_direction. The direction compared below is whatever
-            ' the last decoded message left in it.
+            ' This packet does not set slot_direction. The direction is copied from the previous
+            ' entry for this slot.
             Dim pk As PkSetSlotFunc5to8 = objPacket
             slot_number = pk.Slot
 
@@ -508,8 +507,7 @@ Partial Public Class frmSlots
             slot_f7 = pk.Functions(2)
             slot_f8 = pk.Functions(3)
             ' end of decoding Loconet
-            If slots_msg(slot_number, slot_nr_previous_counter).direction <> slot_direction Then slots_msg(slot_number, slot_nr_counter).direction_changed = True
-            slots_msg(slot_number, slot_nr_counter).direction = slot_direction
+            slots_msg(slot_number, slot_nr_counter).direction = slots_msg(slot_number, slot_nr_previous_counter).direction
 
 
             If slots_msg(slot_number, slot_nr_previous_counter).f5 <> slot_f5 Then slots_msg(slot_number, slot_nr_counter).f5_changed = True
