@@ -394,14 +394,14 @@ Partial Public Class frmSlots
 
         regkey_slot = Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker\Slot", True)
         If regkey_slot Is Nothing Then
-            regkey_slot = Registry.CurrentUser.OpenSubKey("Software", True)
-            regkey_slot = regkey_slot.CreateSubKey("Loconet-Checker\Slot")
+            regkey_slot = Registry.CurrentUser.CreateSubKey("Software\Loconet-Checker\Slot")
         End If
 
         For i = 0 To ZoneCol
             slot_name = "DispCol" & i
             regkey_slot.SetValue(slot_name, SlotGrid.Cols(i).Width)
         Next
+        regkey_slot.Close()
 
     End Sub
 #End Region
