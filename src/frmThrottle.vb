@@ -40,6 +40,7 @@ Partial Public Class frmThrottle
         If regkeyApp Is Nothing Then
             regkeySoftware = Registry.CurrentUser.OpenSubKey("Software", True)
             regkeyApp = regkeySoftware.CreateSubKey("Loconet-Checker")
+            regkeySoftware.Close()
         End If
         ' Bounds are saved only in the normal state, so a minimized or maximized window does not
         ' overwrite the last restorable position and size.
