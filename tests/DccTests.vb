@@ -18,12 +18,15 @@ Public Class DccTests
             tester.SendText("PRICOM Design DCC Pocket Tester - Version 1.52" & vbCrLf)
             tester.Expect("46 0A 54 0A")
             tester.SendText("ADR=0003 CMD=Speed    STP=128   DIR=FWD SPD=0042" & vbCrLf &
-                            "ADR=0003 CMD=Function GRP=F0-4  VAL=10010" & vbCrLf)
+                            "ADR=0003 CMD=Function GRP=F0-4  VAL=10010" & vbCrLf &
+                            "ADR=0012 CMD=Accessry VAL=Left          ACT=On" & vbCrLf)
             LoconetBus.Pump(1000)
             Assert.Equal("DCC Pocket Tester,   Version: 1.52    Comport: COM5   Baudrate: 115200", viewer.StatusBarViewer.Panels(0).Text)
-            Assert.Equal(2, viewer.DCCList.ListCount)
+            Assert.Equal(3, viewer.DCCList.ListCount)
             Assert.Equal("Speed", viewer.DCCList.GetItemText(0, 2))
             Assert.Equal("F0: On  F1: Off  F2: Off  F3: On  F4: Off", viewer.DCCList.GetItemText(1, 4))
+            ' An accessory line whose two-letter action ends it is decoded, not marked Corrupted.
+            Assert.Equal("Switch: Left   Act: On", viewer.DCCList.GetItemText(2, 4))
             Assert.Equal(New Object() {3, " 42", "128", "FWD", True, False, False, True, False},
                          Array.ConvertAll(Of Integer, Object)(New Integer() {0, 1, 2, 3, 4, 5, 6, 7, 8}, Function(col) viewer.LokGrid(1, col)))
             viewer.Close()

@@ -58,6 +58,22 @@ Public Class SensorViewerTests
         ds54.DeleteValue("DS54_1")
     End Sub
 
+    ' The load generator sends speed messages for slot 44 at the rate typed; a cleared rate box is
+    ' left alone while the user types the new rate.
+    <Fact>
+    Public Sub LoadMessagesGoOutAtTheRateTyped()
+        Using bus As New LoconetBus()
+            Dim main As LoconetChecker = Open(bus)
+            Dim bdl As frmBDL = LoconetBus.Child(Of frmBDL)(main)
+            bdl.TextBoxMsg_sec.Text = ""
+            bdl.TextBoxMsg_sec.Text = "20"
+            bdl.RadioButtonStartMsg.Checked = True
+            bus.Expect("A0 2C")
+            bdl.RadioButtonStopMsg.Checked = True
+            Close(main)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub TransponderInBlock6LandsInZone3()
         Using bus As New LoconetBus()

@@ -54,6 +54,13 @@ Public Class SlotMonitorTests
             LoconetBus.Pump(500)
             Assert.Equal(32, CInt(slots.SlotGrid(row, 4)))
             Assert.Equal(True, slots.SlotGrid(row, 7))
+            ' Slot 6 turns to reverse, then slot 5 gets F5 on: slot 5 keeps its own direction.
+            Dim forward As Object = slots.SlotGrid(row, 5)
+            bus.Send("A1 06 20")
+            bus.Send("A2 05 01")
+            LoconetBus.Pump(500)
+            Assert.NotEqual(forward, slots.SlotGrid(RowOfSlot(6), 5))
+            Assert.Equal(forward, slots.SlotGrid(row, 5))
             slots.Close()
             main.Close()
         End Using
