@@ -385,8 +385,9 @@ Public Class LoconetChecker
         ' created on the first run.
         key = Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
         If key Is Nothing Then
-            key = Registry.CurrentUser.OpenSubKey("Software", True)
-            key = key.CreateSubKey("Loconet-Checker")
+            Dim parentKey As Microsoft.Win32.RegistryKey = Registry.CurrentUser.OpenSubKey("Software", True)
+            key = parentKey.CreateSubKey("Loconet-Checker")
+            parentKey.Close()
         End If
 
         registry_pointer = Nothing
@@ -727,8 +728,9 @@ Public Class LoconetChecker
 
         registry_key = Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
         If registry_key Is Nothing Then
-            registry_key = Registry.CurrentUser.OpenSubKey("Software", True)
-            registry_key = registry_key.CreateSubKey("Loconet-Checker")
+            Dim parentKey As Microsoft.Win32.RegistryKey = Registry.CurrentUser.OpenSubKey("Software", True)
+            registry_key = parentKey.CreateSubKey("Loconet-Checker")
+            parentKey.Close()
         End If
 
 

@@ -62,6 +62,7 @@ Public Class frmALMdb
         If regkeyApp Is Nothing Then
             regkeySoftware = Registry.CurrentUser.OpenSubKey("Software", True)
             regkeyApp = regkeySoftware.CreateSubKey("Loconet-Checker")
+            regkeySoftware.Close()
         End If
         If frmALMMask.WindowState = FormWindowState.Normal Then
             regkeyApp.SetValue("frmALMLocationX", CInt(frmALMMask.Location.X))

@@ -16,13 +16,15 @@ Partial Public Class frmBDL
         ' The key is created when missing so that the GetValue calls below never run on Nothing.
         AppKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
         If AppKey Is Nothing Then
-            AppKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
-            AppKey = AppKey.CreateSubKey("Loconet-Checker")
+            Dim parentKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
+            AppKey = parentKey.CreateSubKey("Loconet-Checker")
+            parentKey.Close()
         End If
         BDLKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker\DS54", True)
         If BDLKey Is Nothing Then
-            BDLKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
-            BDLKey = BDLKey.CreateSubKey("Loconet-Checker\DS54")
+            Dim parentKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
+            BDLKey = parentKey.CreateSubKey("Loconet-Checker\DS54")
+            parentKey.Close()
         End If
         ' A value named Number_BDL marks the earlier layout. The whole tree is removed and
         ' recreated empty, so every value read below falls back to its default.
@@ -247,8 +249,9 @@ Partial Public Class frmBDL
 
         BDLKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker\BDL", True)
         If BDLKey Is Nothing Then
-            BDLKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
-            BDLKey = BDLKey.CreateSubKey("Loconet-Checker\BDL")
+            Dim parentKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
+            BDLKey = parentKey.CreateSubKey("Loconet-Checker\BDL")
+            parentKey.Close()
         End If
         If BDLKey.GetValue("DispCol0") <> "" Then
             DispCol0 = CShort(BDLKey.GetValue("DispCol0"))
@@ -274,6 +277,7 @@ Partial Public Class frmBDL
         If BDLKey.GetValue("DispCol7") <> "" Then
             DispCol7 = CShort(BDLKey.GetValue("DispCol7"))
         End If
+        BDLKey.Close()
 
     End Sub
 

@@ -161,8 +161,9 @@ Public Class frmDCCStatistic
         Dim regKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
         'if key does not exist create it
         If regKey Is Nothing Then
-            regKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
-            regKey = regKey.CreateSubKey("Loconet-Checker")
+            Dim parentKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
+            regKey = parentKey.CreateSubKey("Loconet-Checker")
+            parentKey.Close()
         End If
 
         ' A missing value returns Nothing, which converts to False, so a section without a saved
@@ -276,8 +277,9 @@ Public Class frmDCCStatistic
         regKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
         'if key does not exist create it
         If regKey Is Nothing Then
-            regKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
-            regKey = regKey.CreateSubKey("Loconet-Checker")
+            Dim parentKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
+            regKey = parentKey.CreateSubKey("Loconet-Checker")
+            parentKey.Close()
         End If
         ' Position and size are saved only in the normal state, so maximised or minimised bounds
         ' are not stored. The window state is always saved.

@@ -188,8 +188,9 @@ Public Class frmDCCViewer
 
         rk = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
         If rk Is Nothing Then
-            rk = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
-            rk = rk.CreateSubKey("Loconet-Checker")
+            Dim parentKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
+            rk = parentKey.CreateSubKey("Loconet-Checker")
+            parentKey.Close()
         End If
 
         DispCol0Width = 40
@@ -202,8 +203,9 @@ Public Class frmDCCViewer
 
         rk = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker\DCCViewer", True)
         If rk Is Nothing Then
-            rk = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
-            rk = rk.CreateSubKey("Loconet-Checker\DCCViewer")
+            Dim parentKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
+            rk = parentKey.CreateSubKey("Loconet-Checker\DCCViewer")
+            parentKey.Close()
         End If
         ' GetValue returns Nothing for a missing value, and Nothing <> "" is False, so the
         ' position falls back to 200.
@@ -250,10 +252,12 @@ Public Class frmDCCViewer
         DCCList.Splits(0).DisplayColumns(5).Width = DispCol5Width
         DCCList.Splits(0).DisplayColumns(6).Width = DispCol6Width
 
+        rk.Close()
         rk = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
         If rk Is Nothing Then
-            rk = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
-            rk = rk.CreateSubKey("Loconet-Checker")
+            Dim parentKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
+            rk = parentKey.CreateSubKey("Loconet-Checker")
+            parentKey.Close()
         End If
 
         ' A missing value reads as False, which turns the filter on below.
@@ -679,8 +683,9 @@ L1:
 
         rk = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
         If rk Is Nothing Then
-            rk = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
-            rk = rk.CreateSubKey("Loconet-Checker")
+            Dim parentKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
+            rk = parentKey.CreateSubKey("Loconet-Checker")
+            parentKey.Close()
         End If
 
         ' Location and size are stored only in Normal state, so maximised or minimised bounds are
@@ -696,8 +701,9 @@ L1:
 
         rk = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker\DCCViewer", True)
         If rk Is Nothing Then
-            rk = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
-            rk = rk.CreateSubKey("Loconet-Checker\DCCViewer")
+            Dim parentKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
+            rk = parentKey.CreateSubKey("Loconet-Checker\DCCViewer")
+            parentKey.Close()
         End If
 
         ' Loop bounds must match the column counts and the key names read in Load: 7 list columns,
@@ -712,6 +718,7 @@ L1:
         For myCounter = 0 To 17 '04.09.07
             rk.SetValue("LokCol" & myCounter, LokGrid.Cols(myCounter).Width)
         Next
+        rk.Close()
 
     End Sub
 
@@ -1100,11 +1107,13 @@ L1:
 
         rk = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker\DCCViewer", True)
         If rk Is Nothing Then
-            rk = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
-            rk = rk.CreateSubKey("Loconet-Checker\DCCViewer")
+            Dim parentKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", True)
+            rk = parentKey.CreateSubKey("Loconet-Checker\DCCViewer")
+            parentKey.Close()
         End If
 
         rk.SetValue("DCCSplitMittePos", DCCSplitMittePos)
+        rk.Close()
 
     End Sub
 

@@ -37,8 +37,9 @@ Public Class frmLoconetViewer
         sk1 = Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker\Viewer", True)
         'if there is no key then create one
         If sk1 Is Nothing Then
-            sk1 = Registry.CurrentUser.OpenSubKey("Software", True)
-            sk1 = sk1.CreateSubKey("Loconet-Checker\Viewer")
+            Dim parentKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software", True)
+            sk1 = parentKey.CreateSubKey("Loconet-Checker\Viewer")
+            parentKey.Close()
         End If
         ' A missing value returns Nothing, which compares equal to "" with Option Strict Off, so
         ' the default width is kept. A stored value outside the Int16 range would fail on
@@ -166,8 +167,9 @@ Public Class frmLoconetViewer
         sk1 = Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
         'if there is no key then create one
         If sk1 Is Nothing Then
-            sk1 = Registry.CurrentUser.OpenSubKey("Software", True)
-            sk1 = sk1.CreateSubKey("Loconet-Checker")
+            Dim parentKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software", True)
+            sk1 = parentKey.CreateSubKey("Loconet-Checker")
+            parentKey.Close()
         End If
         'save the current config of windows form
         If LoconetChecker.frmLoconetViewerMask.WindowState = System.Windows.Forms.FormWindowState.Normal Then
@@ -268,8 +270,9 @@ Public Class frmLoconetViewer
         sk1 = Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker\Viewer", True)
         'if there is no key then create one
         If sk1 Is Nothing Then
-            sk1 = Registry.CurrentUser.OpenSubKey("Software", True)
-            sk1 = sk1.CreateSubKey("Loconet-Checker\Viewer")
+            Dim parentKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software", True)
+            sk1 = parentKey.CreateSubKey("Loconet-Checker\Viewer")
+            parentKey.Close()
         End If
         sk1.SetValue("DispCol0", DispCol0)
         sk1.SetValue("DispCol1", DispCol1)

@@ -144,8 +144,9 @@ Public Class frmOptions
         Dim rk As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
         'if there is no key then create one
         If rk Is Nothing Then
-            rk = Registry.CurrentUser.OpenSubKey("Software", True)
-            rk = rk.CreateSubKey("Loconet-Checker")
+            Dim parentKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software", True)
+            rk = parentKey.CreateSubKey("Loconet-Checker")
+            parentKey.Close()
         End If
         Return rk
     End Function

@@ -125,8 +125,9 @@ Public Class frmReplay
         sk1 = Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
         'if there is no key then create one
         If sk1 Is Nothing Then
-            sk1 = Registry.CurrentUser.OpenSubKey("Software", True)
-            sk1 = sk1.CreateSubKey("Loconet-Checker")
+            Dim parentKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software", True)
+            sk1 = parentKey.CreateSubKey("Loconet-Checker")
+            parentKey.Close()
         End If
         'save the current config of windows form
         If Me.WindowState = System.Windows.Forms.FormWindowState.Normal Then

@@ -49,7 +49,9 @@ Partial Public Class frmSettingDS54
     Private Function DS54Key() As RegistryKey
         DS54Key = Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker\DS54", True)
         If DS54Key Is Nothing Then
-            DS54Key = Registry.CurrentUser.OpenSubKey("Software", True).CreateSubKey("Loconet-Checker\DS54")
+            Dim parentKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software", True)
+            DS54Key = parentKey.CreateSubKey("Loconet-Checker\DS54")
+            parentKey.Close()
         End If
     End Function
 
@@ -58,6 +60,7 @@ Partial Public Class frmSettingDS54
         For i As Integer = 1 To 96
             Me.Controls("DS54_" & i).Text = CStr(sk1.GetValue("DS54_" & i))
         Next
+        sk1.Close()
     End Sub
 
     Private Sub frmSettingDS54_Unload(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
@@ -71,6 +74,7 @@ Partial Public Class frmSettingDS54
                 sk1.SetValue("DS54_" & i, "")
             End If
         Next
+        sk1.Close()
         sk1 = Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
         If Me.WindowState = System.Windows.Forms.FormWindowState.Normal Then
             sk1.SetValue("frmDS54LocationX", Me.Location.X)

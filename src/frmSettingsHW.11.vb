@@ -261,8 +261,9 @@ Partial Public Class frmSettingsHW
                     ' HKCU\Software, so the setup is saved per user.
                     key = Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
                     If key Is Nothing Then
-                        key = Registry.CurrentUser.OpenSubKey("Software", True)
-                        key = key.CreateSubKey("Loconet-Checker")
+                        Dim parentKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software", True)
+                        key = parentKey.CreateSubKey("Loconet-Checker")
+                        parentKey.Close()
                     End If
                     key.SetValue("BDL", BDLstring)
                     key.SetValue("BDLNumber", Number_of_BDL)
@@ -272,6 +273,7 @@ Partial Public Class frmSettingsHW
                     key = Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker\OPSW_BDL", True)
                     If key Is Nothing Then
                     Else
+                        key.Close()
                         key = Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
                         key.DeleteSubKey("OPSW_BDL")
                     End If
@@ -358,8 +360,9 @@ Partial Public Class frmSettingsHW
                     Next
                     key = Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
                     If key Is Nothing Then
-                        key = Registry.CurrentUser.OpenSubKey("Software", True)
-                        key = key.CreateSubKey("Loconet-Checker")
+                        Dim parentKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software", True)
+                        key = parentKey.CreateSubKey("Loconet-Checker")
+                        parentKey.Close()
                     End If
                     key.SetValue("DS64", DS64string)
                     key.SetValue("DS64Number", Number_of_DS64)
@@ -368,6 +371,7 @@ Partial Public Class frmSettingsHW
                     key = Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker\OPSW_DS64", True)
                     If key Is Nothing Then
                     Else
+                        key.Close()
                         key = Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
                         key.DeleteSubKey("OPSW_DS64")
                     End If
@@ -452,8 +456,9 @@ Partial Public Class frmSettingsHW
                     Next
                     key = Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
                     If key Is Nothing Then
-                        key = Registry.CurrentUser.OpenSubKey("Software", True)
-                        key = key.CreateSubKey("Loconet-Checker")
+                        Dim parentKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software", True)
+                        key = parentKey.CreateSubKey("Loconet-Checker")
+                        parentKey.Close()
                     End If
                     key.SetValue("PM", PMstring)
                     key.SetValue("PMNumber", Number_of_PM)
@@ -462,6 +467,7 @@ Partial Public Class frmSettingsHW
                     key = Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker\OPSW_PM", True)
                     If key Is Nothing Then
                     Else
+                        key.Close()
                         key = Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
                         key.DeleteSubKey("OPSW_PM")
                     End If
@@ -544,8 +550,9 @@ Partial Public Class frmSettingsHW
                     Next
                     key = Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
                     If key Is Nothing Then
-                        key = Registry.CurrentUser.OpenSubKey("Software", True)
-                        key = key.CreateSubKey("Loconet-Checker")
+                        Dim parentKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software", True)
+                        key = parentKey.CreateSubKey("Loconet-Checker")
+                        parentKey.Close()
                     End If
                     key.SetValue("SE", Sestring)
                     key.SetValue("SENumber", Number_of_SE)
@@ -554,6 +561,7 @@ Partial Public Class frmSettingsHW
                     key = Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker\OPSW_SE", True)
                     If key Is Nothing Then
                     Else
+                        key.Close()
                         key = Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
                         key.DeleteSubKey("OPSW_SE")
                     End If
@@ -624,8 +632,9 @@ Partial Public Class frmSettingsHW
                     If Number_of_CML = 0 Then
                         key = Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
                         If key Is Nothing Then
-                            key = Registry.CurrentUser.OpenSubKey("Software", True)
-                            key = key.CreateSubKey("Loconet-Checker")
+                            Dim parentKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software", True)
+                            key = parentKey.CreateSubKey("Loconet-Checker")
+                            parentKey.Close()
                         End If
                         key.SetValue("CML", "")
                         key.SetValue("CMLNumber", Number_of_CML)
@@ -695,8 +704,9 @@ Partial Public Class frmSettingsHW
 
                     key = Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
                     If key Is Nothing Then
-                        key = Registry.CurrentUser.OpenSubKey("Software", True)
-                        key = key.CreateSubKey("Loconet-Checker")
+                        Dim parentKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software", True)
+                        key = parentKey.CreateSubKey("Loconet-Checker")
+                        parentKey.Close()
                     End If
                     key.SetValue("LocoIO", LocoIOstring)
                     key.SetValue("LocoIONumber", Number_of_LocoIO)

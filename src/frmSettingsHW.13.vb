@@ -100,6 +100,7 @@ Partial Public Class frmSettingsHW
             Next Y
             MessageBox.Show("DS64-OPSW successfully saved", "Save DS64-OPSW", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
+        regKey.Close()
     End Sub
 
     ''' <summary>
@@ -155,6 +156,7 @@ Partial Public Class frmSettingsHW
                     End If
                 Next X
             Next Y
+            regKey.Close()
             BDL_grid.Redraw = True
             If difference = False Then
                 MessageBox.Show("No differences found!", "Compare BDL-OPSW", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -291,6 +293,7 @@ Partial Public Class frmSettingsHW
 
             MessageBox.Show("CommandStation-OPSW successfully saved", "Save CommandStation-OPSW", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
+        regKey.Close()
     End Sub
 
     ''' <summary>
@@ -394,6 +397,7 @@ Partial Public Class frmSettingsHW
         End If
 trash1:
         DCS_grid.Redraw = True
+        regKey.Close()
 
     End Sub
 

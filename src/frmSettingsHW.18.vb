@@ -116,6 +116,7 @@ Partial Public Class frmSettingsHW
             Next
             MessageBox.Show("PM-OPSW successfully saved", "Save PM-OPSW", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
+        ks.Close()
     End Sub
 #End Region
 

@@ -238,8 +238,9 @@ Partial Public Class frmSlots
         ' never Nothing past this point.
         setting_key = Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
         If setting_key Is Nothing Then
-            setting_key = Registry.CurrentUser.OpenSubKey("Software", True)
-            setting_key = setting_key.CreateSubKey("Loconet-Checker")
+            Dim parentKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software", True)
+            setting_key = parentKey.CreateSubKey("Loconet-Checker")
+            parentKey.Close()
         End If
         ' GetValue returns Nothing for a missing value, and with Option Strict Off that compares
         ' equal to "". A missing setting therefore falls back to the default in the Else branch.
@@ -297,6 +298,7 @@ Partial Public Class frmSlots
                     SlotGrid.Cols.Item(i).Width = setting_key.GetValue("DispCol" & i)
                 End If
             Next i
+            setting_key.Close()
         End If
 
         CheckBoxAutoRefresh.Checked = SlotAutorefresh

@@ -174,6 +174,7 @@ Public Class frmTurnoutChecker
         If regkeyApp Is Nothing Then
             regkeySoftware = Registry.CurrentUser.OpenSubKey("Software", True)
             regkeyApp = regkeySoftware.CreateSubKey("Loconet-Checker")
+            regkeySoftware.Close()
         End If
         If frmTurnoutMask.WindowState = FormWindowState.Normal Then
             regkeyApp.SetValue("frmTurnoutLocationX", CInt(frmTurnoutMask.Location.X))
