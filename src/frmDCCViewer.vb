@@ -1014,6 +1014,7 @@ L1:
             DCCDetailAdr = SwitchGrid.Item(SwitchGrid.Row, 0)
             Dim newfrmdccMessages As New frmdccMessages
             newfrmdccMessages.ShowDialog(Me)
+            newfrmdccMessages.Dispose()
         End If
 
     End Sub
@@ -1027,6 +1028,7 @@ L1:
             DCCDetailAdr = LokGrid.Item(LokGrid.Row, 0)
             Dim newfrmdccMessages As New frmdccMessages
             newfrmdccMessages.ShowDialog(Me)
+            newfrmdccMessages.Dispose()
         End If
 
     End Sub

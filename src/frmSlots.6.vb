@@ -429,6 +429,7 @@ Partial Public Class frmSlots
         If SlotGrid.Row > 0 And slots_msg(grid_x, 0).counter > 0 Then
             Dim frmSlotMessages As New frmSlotMessages
             frmSlotMessages.ShowDialog(Me)
+            frmSlotMessages.Dispose()
         End If
 
     End Sub
