@@ -237,6 +237,9 @@ Partial Public Class frmSettingsHW
 
     Private Sub settingsHW_Unload(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Closed
         Dim regSubKey As Microsoft.Win32.RegistryKey
+        myTimerDCS.Stop()
+        RemoveHandler myTimerDCS.Tick, AddressOf TimerEventDCS
+        RemoveHandler LoconetChecker.LoconetAPI.RxPacketOnSyncThread, AddressOf RxPacketDCSHW
         If onlyCommandStation Then
             frmCommandStationActive = False
             regSubKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
