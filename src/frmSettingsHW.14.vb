@@ -241,6 +241,10 @@ Finish:
                 QueryCounter = 1
                 If BoardCounter < 40 Then
                     BoardCounter += 1
+                Else
+                    RemoveHandler LoconetChecker.LoconetAPI.RxPacketOnSyncThread, AddressOf RxPacketSE
+                    RemoveHandler myTimerAckSE.Tick, AddressOf TimerEventAckSE
+                    Exit Sub
                 End If
             End If
         Loop
