@@ -79,37 +79,37 @@ Partial Public Class frmSettingsHW
                         DCS_OPSW(3).state = opsw_state.closed
                     End If
                 End If
-                ' Purge uses switches 13, 14 and 15 together. ConstNumberPMLogic is 14, so it is
-                ' the middle one. For example, "600 seconds" gives closed, thrown, thrown.
+                ' Purge uses switches 13, 14 and 15 together. For example, "600 seconds" gives
+                ' closed, thrown, thrown.
                 If n = DCS100Purge And cmd_type = ("DCS100") Or n = DCS50Purge And cmd_type = ("DCS50") Then
                     cr_changed.Style = cs_DCSPurgeChanged
                     DCS_OPSW(13).modified = True
-                    DCS_OPSW(ConstNumberPMLogic).modified = True
+                    DCS_OPSW(14).modified = True
                     DCS_OPSW(15).modified = True
                     Dim ctxt As String = DCS_grid(row, col)
                     If ctxt = "200 seconds" Then
                         DCS_OPSW(13).state = opsw_state.thrown
-                        DCS_OPSW(ConstNumberPMLogic).state = opsw_state.thrown
+                        DCS_OPSW(14).state = opsw_state.thrown
                         DCS_OPSW(15).state = opsw_state.thrown
                     End If
                     If ctxt = "200 seconds, force speed to 0" Then
                         DCS_OPSW(13).state = opsw_state.thrown
-                        DCS_OPSW(ConstNumberPMLogic).state = opsw_state.thrown
+                        DCS_OPSW(14).state = opsw_state.thrown
                         DCS_OPSW(15).state = opsw_state.closed
                     End If
                     If ctxt = "600 seconds" Then
                         DCS_OPSW(13).state = opsw_state.closed
-                        DCS_OPSW(ConstNumberPMLogic).state = opsw_state.thrown
+                        DCS_OPSW(14).state = opsw_state.thrown
                         DCS_OPSW(15).state = opsw_state.thrown
                     End If
                     If ctxt = "600 seconds, force speed to 0" Then
                         DCS_OPSW(13).state = opsw_state.closed
-                        DCS_OPSW(ConstNumberPMLogic).state = opsw_state.thrown
+                        DCS_OPSW(14).state = opsw_state.thrown
                         DCS_OPSW(15).state = opsw_state.closed
                     End If
                     If ctxt = "Disabled" Then
                         DCS_OPSW(13).state = opsw_state.closed
-                        DCS_OPSW(ConstNumberPMLogic).state = opsw_state.closed
+                        DCS_OPSW(14).state = opsw_state.closed
                         DCS_OPSW(15).state = opsw_state.closed
                     End If
                 End If
@@ -125,64 +125,63 @@ Partial Public Class frmSettingsHW
                         DCS_OPSW(18).state = opsw_state.closed
                     End If
                 End If
-                ' Switches 21, 22 and 23 together select the decoder format. ConstNumberOPSWDS64
-                ' is 21. For example, "28 step" gives closed, closed, thrown, and "128 step" gives
-                ' thrown, thrown, thrown.
+                ' Switches 21, 22 and 23 together select the decoder format. For example, "28 step"
+                ' gives closed, closed, thrown, and "128 step" gives thrown, thrown, thrown.
                 If n = DCS100New And cmd_type = ("DCS100") Or n = DCS50New And cmd_type = ("DCS50") Then
                     cr_changed.Style = cs_DCSstepsChanged
-                    DCS_OPSW(ConstNumberOPSWDS64).modified = True
+                    DCS_OPSW(21).modified = True
                     DCS_OPSW(22).modified = True
                     DCS_OPSW(23).modified = True
                     Dim ctxt As String = DCS_grid(row, col)
                     If ctxt = "128 step FX" Then
-                        DCS_OPSW(ConstNumberOPSWDS64).state = opsw_state.thrown
+                        DCS_OPSW(21).state = opsw_state.thrown
                         DCS_OPSW(22).state = opsw_state.thrown
                         DCS_OPSW(23).state = opsw_state.closed
                     End If
                     If ctxt = "128 step" Then
-                        DCS_OPSW(ConstNumberOPSWDS64).state = opsw_state.thrown
+                        DCS_OPSW(21).state = opsw_state.thrown
                         DCS_OPSW(22).state = opsw_state.thrown
                         DCS_OPSW(23).state = opsw_state.thrown
                     End If
                     If ctxt = "Motorola Trinary" Then
-                        DCS_OPSW(ConstNumberOPSWDS64).state = opsw_state.thrown
+                        DCS_OPSW(21).state = opsw_state.thrown
                         DCS_OPSW(22).state = opsw_state.closed
                         DCS_OPSW(23).state = opsw_state.thrown
                     End If
                     If ctxt = "14 step" Then
-                        DCS_OPSW(ConstNumberOPSWDS64).state = opsw_state.closed
+                        DCS_OPSW(21).state = opsw_state.closed
                         DCS_OPSW(22).state = opsw_state.thrown
                         DCS_OPSW(23).state = opsw_state.thrown
                     End If
                     If ctxt = "28 step" Then
-                        DCS_OPSW(ConstNumberOPSWDS64).state = opsw_state.closed
+                        DCS_OPSW(21).state = opsw_state.closed
                         DCS_OPSW(22).state = opsw_state.closed
                         DCS_OPSW(23).state = opsw_state.thrown
                     End If
                     If ctxt = "28 step FX" Then
-                        DCS_OPSW(ConstNumberOPSWDS64).state = opsw_state.closed
+                        DCS_OPSW(21).state = opsw_state.closed
                         DCS_OPSW(22).state = opsw_state.closed
                         DCS_OPSW(23).state = opsw_state.closed
                     End If
                 End If
-                ' Switches 33 and 34 (ConstNumberDS64Logic) together select the power-up
+                ' Switches 33 and 34 together select the power-up
                 ' behaviour. "Default" throws both.
                 If n = DCS100power And cmd_type = ("DCS100") Or n = DCS50power And cmd_type = ("DCS50") Then
                     cr_changed.Style = cs_DCSPowerChanged
                     DCS_OPSW(33).modified = True
-                    DCS_OPSW(ConstNumberDS64Logic).modified = True
+                    DCS_OPSW(34).modified = True
                     Dim ctxt As String = DCS_grid(row, col)
                     If ctxt = "Restore to prior state" Then
                         DCS_OPSW(33).state = opsw_state.closed
-                        DCS_OPSW(ConstNumberDS64Logic).state = opsw_state.thrown
+                        DCS_OPSW(34).state = opsw_state.thrown
                     End If
                     If ctxt = "Set to run state" Then
                         DCS_OPSW(33).state = opsw_state.closed
-                        DCS_OPSW(ConstNumberDS64Logic).state = opsw_state.closed
+                        DCS_OPSW(34).state = opsw_state.closed
                     End If
                     If ctxt = "Default" Then
                         DCS_OPSW(33).state = opsw_state.thrown
-                        DCS_OPSW(ConstNumberDS64Logic).state = opsw_state.thrown
+                        DCS_OPSW(34).state = opsw_state.thrown
                     End If
                 End If
                 ' The slot count row exists only for the DCS100. "23" throws switch 44 and "119"
@@ -268,8 +267,7 @@ Partial Public Class frmSettingsHW
                             cml_boards_tmp(Number_of_CMLtmp).number = cmlserial
                             cml_boards_tmp(Number_of_CMLtmp).b13 = t.Bytes.Item(13)
                             cml_boards_tmp(Number_of_CMLtmp).b10 = t.Bytes.Item(10)
-                            ' ConstNumberPMLogic is 14 here, so this is packet byte 14.
-                            cml_boards_tmp(Number_of_CMLtmp).b14 = t.Bytes.Item(ConstNumberPMLogic)
+                            cml_boards_tmp(Number_of_CMLtmp).b14 = t.Bytes.Item(14)
 
                             ' A type of 0 matches no branch, so the type, product and description
                             ' fields keep the values they already had.

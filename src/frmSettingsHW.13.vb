@@ -488,7 +488,7 @@ trash1:
             (DCS_OPSW(5).state << 4) + (DCS_OPSW(6).state << 5) + (DCS_OPSW(7).state << 6) + (DCS_OPSW(8).state << 7)
         PktRdWrSlot.Bytes(3) = val
         val = DCS_OPSW(9).state + (DCS_OPSW(10).state << 1) + (DCS_OPSW(11).state << 2) + (DCS_OPSW(12).state << 3) + _
-           (DCS_OPSW(13).state << 4) + (DCS_OPSW(15 - 1).state << 5) + (DCS_OPSW(15).state << 6) + (DCS_OPSW(16).state << 7)
+           (DCS_OPSW(13).state << 4) + (DCS_OPSW(14).state << 5) + (DCS_OPSW(15).state << 6) + (DCS_OPSW(16).state << 7)
         PktRdWrSlot.Bytes(4) = val
         val = DCS_OPSW(17).state + (DCS_OPSW(18).state << 1) + (DCS_OPSW(19).state << 2) + (DCS_OPSW(20).state << 3) + _
             (DCS_OPSW(21).state << 4) + (DCS_OPSW(22).state << 5) + (DCS_OPSW(23).state << 6) + (DCS_OPSW(24).state << 7)

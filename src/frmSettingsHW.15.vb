@@ -275,9 +275,7 @@ ExitCompare:
             If z = DCS100Purge And cmd_type = "DCS100" Or z = DCS50Purge And cmd_type = "DCS50" Then
                 cr_default.Style = cs_DCSPurgeDefault
                 DCS_OPSW_default(13).modified = True
-                ' ConstNumberPMLogic (14) is used here as switch number 14. Changing that constant
-                ' would move this switch.
-                DCS_OPSW_default(ConstNumberPMLogic).modified = True
+                DCS_OPSW_default(14).modified = True
                 DCS_OPSW_default(15).modified = True
                 value = DCS_grid.Item(y, x)
                 ' Only exact grid texts set states. Any other text leaves the states as they were
@@ -285,23 +283,23 @@ ExitCompare:
                 ' thrown, 15 thrown.
                 If value = "200 seconds" Then
                     DCS_OPSW_default(13).state = opsw_state.thrown
-                    DCS_OPSW_default(ConstNumberPMLogic).state = opsw_state.thrown
+                    DCS_OPSW_default(14).state = opsw_state.thrown
                     DCS_OPSW_default(15).state = opsw_state.thrown
                 ElseIf value = "200 seconds, force speed to 0" Then
                     DCS_OPSW_default(13).state = opsw_state.thrown
-                    DCS_OPSW_default(ConstNumberPMLogic).state = opsw_state.thrown
+                    DCS_OPSW_default(14).state = opsw_state.thrown
                     DCS_OPSW_default(15).state = opsw_state.closed
                 ElseIf value = "600 seconds" Then
                     DCS_OPSW_default(13).state = opsw_state.closed
-                    DCS_OPSW_default(ConstNumberPMLogic).state = opsw_state.thrown
+                    DCS_OPSW_default(14).state = opsw_state.thrown
                     DCS_OPSW_default(15).state = opsw_state.thrown
                 ElseIf value = "600 seconds, force speed to 0" Then
                     DCS_OPSW_default(13).state = opsw_state.closed
-                    DCS_OPSW_default(ConstNumberPMLogic).state = opsw_state.thrown
+                    DCS_OPSW_default(14).state = opsw_state.thrown
                     DCS_OPSW_default(15).state = opsw_state.closed
                 ElseIf value = "Disabled" Then
                     DCS_OPSW_default(13).state = opsw_state.closed
-                    DCS_OPSW_default(ConstNumberPMLogic).state = opsw_state.closed
+                    DCS_OPSW_default(14).state = opsw_state.closed
                     DCS_OPSW_default(15).state = opsw_state.closed
                 End If
             End If
@@ -318,34 +316,34 @@ ExitCompare:
             End If
             If z = DCS100New And cmd_type = "DCS100" Or z = DCS50New And cmd_type = "DCS50" Then
                 cr_default.Style = cs_DCSstepsDefault
-                ' ConstNumberOPSWDS64 (21) serves as switch number 21 here. Switches 21, 22 and 23
-                ' together encode the step mode, e.g. "28 step" gives closed, closed, thrown.
-                DCS_OPSW_default(ConstNumberOPSWDS64).modified = True
+                ' Switches 21, 22 and 23 together encode the step mode, e.g. "28 step" gives
+                ' closed, closed, thrown.
+                DCS_OPSW_default(21).modified = True
                 DCS_OPSW_default(22).modified = True
                 DCS_OPSW_default(23).modified = True
                 value = DCS_grid.Item(y, x)
                 If value = "128 step FX" Then
-                    DCS_OPSW_default(ConstNumberOPSWDS64).state = opsw_state.thrown
+                    DCS_OPSW_default(21).state = opsw_state.thrown
                     DCS_OPSW_default(22).state = opsw_state.thrown
                     DCS_OPSW_default(23).state = opsw_state.closed
                 ElseIf value = "128 step" Then
-                    DCS_OPSW_default(ConstNumberOPSWDS64).state = opsw_state.thrown
+                    DCS_OPSW_default(21).state = opsw_state.thrown
                     DCS_OPSW_default(22).state = opsw_state.thrown
                     DCS_OPSW_default(23).state = opsw_state.thrown
                 ElseIf value = "Motorola Trinary" Then
-                    DCS_OPSW_default(ConstNumberOPSWDS64).state = opsw_state.thrown
+                    DCS_OPSW_default(21).state = opsw_state.thrown
                     DCS_OPSW_default(22).state = opsw_state.closed
                     DCS_OPSW_default(23).state = opsw_state.thrown
                 ElseIf value = "14 step" Then
-                    DCS_OPSW_default(ConstNumberOPSWDS64).state = opsw_state.closed
+                    DCS_OPSW_default(21).state = opsw_state.closed
                     DCS_OPSW_default(22).state = opsw_state.thrown
                     DCS_OPSW_default(23).state = opsw_state.thrown
                 ElseIf value = "28 step" Then
-                    DCS_OPSW_default(ConstNumberOPSWDS64).state = opsw_state.closed
+                    DCS_OPSW_default(21).state = opsw_state.closed
                     DCS_OPSW_default(22).state = opsw_state.closed
                     DCS_OPSW_default(23).state = opsw_state.thrown
                 ElseIf value = "28 step FX" Then
-                    DCS_OPSW_default(ConstNumberOPSWDS64).state = opsw_state.closed
+                    DCS_OPSW_default(21).state = opsw_state.closed
                     DCS_OPSW_default(22).state = opsw_state.closed
                     DCS_OPSW_default(23).state = opsw_state.closed
                 End If
@@ -353,19 +351,18 @@ ExitCompare:
             If z = DCS100power And cmd_type = "DCS100" Or z = DCS50power And cmd_type = "DCS50" Then
                 cr_default.Style = cs_DCSPowerDefault
                 DCS_OPSW_default(33).modified = True
-                ' ConstNumberDS64Logic (34) serves as switch number 34 here. "Default" throws both
-                ' 33 and 34.
-                DCS_OPSW_default(ConstNumberDS64Logic).modified = True
+                ' "Default" throws both 33 and 34.
+                DCS_OPSW_default(34).modified = True
                 value = DCS_grid.Item(y, x)
                 If value = "Restore to prior state" Then
                     DCS_OPSW_default(33).state = opsw_state.closed
-                    DCS_OPSW_default(ConstNumberDS64Logic).state = opsw_state.thrown
+                    DCS_OPSW_default(34).state = opsw_state.thrown
                 ElseIf value = "Set to run state" Then
                     DCS_OPSW_default(33).state = opsw_state.closed
-                    DCS_OPSW_default(ConstNumberDS64Logic).state = opsw_state.closed
+                    DCS_OPSW_default(34).state = opsw_state.closed
                 ElseIf value = "Default" Then
                     DCS_OPSW_default(33).state = opsw_state.thrown
-                    DCS_OPSW_default(ConstNumberDS64Logic).state = opsw_state.thrown
+                    DCS_OPSW_default(34).state = opsw_state.thrown
                 End If
             End If
             ' The jump setting exists only for DCS50, and the slot setting below only for DCS100.

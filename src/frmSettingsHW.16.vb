@@ -73,7 +73,7 @@ Partial Public Class frmSettingsHW
                 End Select
             End If
 
-            If z = ConstNumberPMLogic Then
+            If z = 14 Then
                 cr_default.Style = cs_DS64comboStartupDefault
 
                 DS64_OPSW(x - 1, 8).modified = True
@@ -103,14 +103,13 @@ Partial Public Class frmSettingsHW
             If z = 23 Then
                 cr_default.Style = cs_DS64comboPriorityDefault
 
-                ' Switch index 14, the same value as ConstNumberPMLogic.
-                DS64_OPSW(x - 1, ConstNumberPMLogic).modified = True
+                DS64_OPSW(x - 1, 14).modified = True
 
                 Select Case CStr(DS64_Grid(y, x))
                     Case "Loconet"
-                        DS64_OPSW(x - 1, ConstNumberPMLogic).state = opsw_state.thrown
+                        DS64_OPSW(x - 1, 14).state = opsw_state.thrown
                     Case "Track"
-                        DS64_OPSW(x - 1, ConstNumberPMLogic).state = opsw_state.closed
+                        DS64_OPSW(x - 1, 14).state = opsw_state.closed
                 End Select
             End If
 
@@ -130,13 +129,13 @@ Partial Public Class frmSettingsHW
             If z = 17 Then
                 cr_default.Style = cs_DS64comboMsgDefault
 
-                DS64_OPSW(x - 1, ConstNumberOPSWDS64).modified = True
+                DS64_OPSW(x - 1, 21).modified = True
 
                 Select Case CStr(DS64_Grid(y, x))
                     Case "B1"
-                        DS64_OPSW(x - 1, ConstNumberOPSWDS64).state = opsw_state.closed
+                        DS64_OPSW(x - 1, 21).state = opsw_state.closed
                     Case "B2"
-                        DS64_OPSW(x - 1, ConstNumberOPSWDS64).state = opsw_state.thrown
+                        DS64_OPSW(x - 1, 21).state = opsw_state.thrown
                 End Select
             End If
 

@@ -304,7 +304,7 @@ Partial Public Class frmSettingsHW
             Case 2 : cs = cs_DS64combotype : v = 1 - v
             Case 3 : cs = cs_DS64comboTime : v = group_value(DS64_OPSW, board, New Integer() {2, 3, 4, 5})
             Case 13 : cs = cs_DS64comboLast
-            Case ConstNumberPMLogic : cs = cs_DS64comboStartup
+            Case 14 : cs = cs_DS64comboStartup
             Case 17 : cs = cs_DS64comboMsg : v = 1 - v
             Case 23 : cs = cs_DS64comboPriority
         End Select

@@ -117,7 +117,7 @@ Partial Class frmSettingsHW
         Me.ComboBoxDCS.Items.AddRange(New Object() {"Easy View", "Major Opsw", "All Opsw"})
         Me.ComboBoxDCS.Location = New System.Drawing.Point(16, 8)
         Me.ComboBoxDCS.Name = "ComboBoxDCS"
-        Me.ComboBoxDCS.Size = New System.Drawing.Size(88, ConstNumberOPSWDS64)
+        Me.ComboBoxDCS.Size = New System.Drawing.Size(88, 21)
         Me.ComboBoxDCS.TabIndex = 254
         Me.ComboBoxDCS.Text = "Easy View"
         '
@@ -209,7 +209,7 @@ Partial Class frmSettingsHW
         Me.ComboBoxBDL.Items.AddRange(New Object() {"Major Opsw", "All Opsw"})
         Me.ComboBoxBDL.Location = New System.Drawing.Point(16, 8)
         Me.ComboBoxBDL.Name = "ComboBoxBDL"
-        Me.ComboBoxBDL.Size = New System.Drawing.Size(88, ConstNumberOPSWDS64)
+        Me.ComboBoxBDL.Size = New System.Drawing.Size(88, 21)
         Me.ComboBoxBDL.TabIndex = 255
         Me.ComboBoxBDL.Text = "Major Opsw"
         '
@@ -299,7 +299,7 @@ Partial Class frmSettingsHW
         Me.ComboBoxPM.Items.AddRange(New Object() {"Easy View", "Major Opsw", "All Opsw"})
         Me.ComboBoxPM.Location = New System.Drawing.Point(16, 8)
         Me.ComboBoxPM.Name = "ComboBoxPM"
-        Me.ComboBoxPM.Size = New System.Drawing.Size(88, ConstNumberOPSWDS64)
+        Me.ComboBoxPM.Size = New System.Drawing.Size(88, 21)
         Me.ComboBoxPM.TabIndex = 255
         Me.ComboBoxPM.Text = "Easy View"
         '
@@ -389,7 +389,7 @@ Partial Class frmSettingsHW
         Me.ComboBoxSe.Items.AddRange(New Object() {"Easy View", "Major Opsw", "All Opsw"})
         Me.ComboBoxSe.Location = New System.Drawing.Point(16, 8)
         Me.ComboBoxSe.Name = "ComboBoxSe"
-        Me.ComboBoxSe.Size = New System.Drawing.Size(88, ConstNumberOPSWDS64)
+        Me.ComboBoxSe.Size = New System.Drawing.Size(88, 21)
         Me.ComboBoxSe.TabIndex = 261
         Me.ComboBoxSe.Text = "Easy View"
         '
@@ -478,7 +478,7 @@ Partial Class frmSettingsHW
         Me.ComboBoxDS64.Items.AddRange(New Object() {"Easy View"})
         Me.ComboBoxDS64.Location = New System.Drawing.Point(16, 11)
         Me.ComboBoxDS64.Name = "ComboBoxDS64"
-        Me.ComboBoxDS64.Size = New System.Drawing.Size(88, ConstNumberOPSWDS64)
+        Me.ComboBoxDS64.Size = New System.Drawing.Size(88, 21)
         Me.ComboBoxDS64.TabIndex = 268
         Me.ComboBoxDS64.Text = "Easy View"
         '

@@ -565,12 +565,8 @@ Partial Public Class frmSettingsHW
         BDL_OPSW(0, 12).def = True
         BDL_OPSW(0, 13).description = "Power only 1/2 second at power up"
         BDL_OPSW(0, 13).def = True
-        ' Several slots are addressed through named constants instead of literals. The same
-        ' constants (ConstNumberPMLogic, ConstNumberOPSWDS64, ConstNumberDCSLogic,
-        ' ConstNumberDS64Logic, ConstNumberOPSWBDL) index the BDL, DS64, PM and SE tables.
-        ' Changing one moves entries in all of these tables at once.
-        BDL_OPSW(0, ConstNumberPMLogic).description = ""
-        BDL_OPSW(0, ConstNumberPMLogic).def = False
+        BDL_OPSW(0, 14).description = ""
+        BDL_OPSW(0, 14).def = False
         BDL_OPSW(0, 15).description = ""
         BDL_OPSW(0, 15).def = False
         BDL_OPSW(0, 16).description = ""
@@ -583,8 +579,8 @@ Partial Public Class frmSettingsHW
         BDL_OPSW(0, 19).def = True
         BDL_OPSW(0, 20).description = "+3mS Phase A Railsynch Transponding"
         BDL_OPSW(0, 20).def = False
-        BDL_OPSW(0, ConstNumberOPSWDS64).description = "+5mS Phase A Railsynch Transponding"
-        BDL_OPSW(0, ConstNumberOPSWDS64).def = False
+        BDL_OPSW(0, 21).description = "+5mS Phase A Railsynch Transponding"
+        BDL_OPSW(0, 21).def = False
         BDL_OPSW(0, 22).description = "+3mS Phase B Railsynch Transponding"
         BDL_OPSW(0, 22).def = False
         BDL_OPSW(0, 23).description = "+5mS Phase B Railsynch Transponding"
@@ -605,12 +601,12 @@ Partial Public Class frmSettingsHW
         BDL_OPSW(0, 30).def = False
         BDL_OPSW(0, 31).description = "+ DS Timing B"
         BDL_OPSW(0, 31).def = False
-        BDL_OPSW(0, ConstNumberDCSLogic).description = ""
-        BDL_OPSW(0, ConstNumberDCSLogic).def = False
+        BDL_OPSW(0, 32).description = ""
+        BDL_OPSW(0, 32).def = False
         BDL_OPSW(0, 33).description = "OPS-Read disabled"
         BDL_OPSW(0, 33).def = True
-        BDL_OPSW(0, ConstNumberDS64Logic).description = ""
-        BDL_OPSW(0, ConstNumberDS64Logic).def = False
+        BDL_OPSW(0, 34).description = ""
+        BDL_OPSW(0, 34).def = False
         BDL_OPSW(0, 35).description = ""
         BDL_OPSW(0, 35).def = False
         BDL_OPSW(0, 36).description = "Ignore GPON"
@@ -631,9 +627,8 @@ Partial Public Class frmSettingsHW
         BDL_OPSW(0, 43).def = True
         BDL_OPSW(0, 44).description = "Extra filter for transponding"
         BDL_OPSW(0, 44).def = True
-        ' This last BDL entry is the only one addressed through ConstNumberOPSWBDL.
-        BDL_OPSW(0, ConstNumberOPSWBDL).description = "Don't send transponding messages at GPOFF"
-        BDL_OPSW(0, ConstNumberOPSWBDL).def = True
+        BDL_OPSW(0, 45).description = "Don't send transponding messages at GPOFF"
+        BDL_OPSW(0, 45).def = True
 
         'DS64 config to default
         DS64_OPSW(0, 1).description = "Static Output Type"
@@ -665,9 +660,8 @@ Partial Public Class frmSettingsHW
 
         DS64_OPSW(0, 8).description = "Regular startup delay of 65ms"
         DS64_OPSW(0, 8).def = True
-        ' OpSw 8 points at the logic row addressed by the same constant, "Startup delay (OpSw
-        ' 08)". Both sides must use ConstNumberPMLogic for this link to hold.
-        DS64_OPSW(0, 8).logic_number = ConstNumberPMLogic
+        ' OpSw 8 points at logic row 14, "Startup delay (OpSw 08)".
+        DS64_OPSW(0, 8).logic_number = 14
 
         DS64_OPSW(0, 9).description = "Set static timeout length (16sec)"
         DS64_OPSW(0, 9).def = True
@@ -689,11 +683,10 @@ Partial Public Class frmSettingsHW
         DS64_OPSW(0, 13).def = True
         DS64_OPSW(0, 13).logic_number = 16
 
-        DS64_OPSW(0, ConstNumberPMLogic).description = "Loconet command priority over track command"
-        DS64_OPSW(0, ConstNumberPMLogic).def = True
-        ' The switch stored at the ConstNumberPMLogic slot points at logic row 23, "Command
-        ' Priority (OpSw 14)".
-        DS64_OPSW(0, ConstNumberPMLogic).logic_number = 23
+        DS64_OPSW(0, 14).description = "Loconet command priority over track command"
+        DS64_OPSW(0, 14).def = True
+        ' OpSw 14 points at logic row 23, "Command Priority (OpSw 14)".
+        DS64_OPSW(0, 14).logic_number = 23
 
         DS64_OPSW(0, 15).description = "Outputs ignores local switch inputs"
         DS64_OPSW(0, 15).def = True
@@ -719,11 +712,11 @@ Partial Public Class frmSettingsHW
         DS64_OPSW(0, 20).def = True
         DS64_OPSW(0, 20).logic_number = 12
 
-        DS64_OPSW(0, ConstNumberOPSWDS64).description = "Send B1 Sensor messages (instead of B2)"
-        DS64_OPSW(0, ConstNumberOPSWDS64).def = True
+        DS64_OPSW(0, 21).description = "Send B1 Sensor messages (instead of B2)"
+        DS64_OPSW(0, 21).def = True
         ' This points at logic row 17, "Type of sensor messages sent (OpSw 21)", which pairs with
         ' the B1/B2 choice list.
-        DS64_OPSW(0, ConstNumberOPSWDS64).logic_number = 17
+        DS64_OPSW(0, 21).logic_number = 17
 
 
 
@@ -767,8 +760,8 @@ Partial Public Class frmSettingsHW
         DS64_OPSW_logic(13).description = "At power on (OpSw 06)"
         DS64_OPSW_logic(13).data_type = data_type.combobox
 
-        DS64_OPSW_logic(ConstNumberPMLogic).description = "Startup delay (OpSw 08)"
-        DS64_OPSW_logic(ConstNumberPMLogic).data_type = data_type.combobox
+        DS64_OPSW_logic(14).description = "Startup delay (OpSw 08)"
+        DS64_OPSW_logic(14).data_type = data_type.combobox
 
         DS64_OPSW_logic(15).description = "Input-Settings"
         DS64_OPSW_logic(15).data_type = data_type.header
@@ -788,10 +781,10 @@ Partial Public Class frmSettingsHW
         DS64_OPSW_logic(20).description = "Input trigger for local routes  (OpSw 11)"
         DS64_OPSW_logic(20).data_type = data_type.bool
 
-        ' The "General" header sits at the ConstNumberOPSWDS64 slot, between "Input trigger for
-        ' local routes" at 20 and "Routes disabled" at 22.
-        DS64_OPSW_logic(ConstNumberOPSWDS64).description = "General"
-        DS64_OPSW_logic(ConstNumberOPSWDS64).data_type = data_type.header
+        ' The "General" header sits at 21, between "Input trigger for local routes" at 20 and
+        ' "Routes disabled" at 22.
+        DS64_OPSW_logic(21).description = "General"
+        DS64_OPSW_logic(21).data_type = data_type.header
 
         DS64_OPSW_logic(22).description = "Routes disabled  (OpSw 16)"
         DS64_OPSW_logic(22).data_type = data_type.bool
@@ -805,8 +798,7 @@ Partial Public Class frmSettingsHW
         DS64_OPSW_logic(25).description = "Factory reset  (OpSw 07)"
         DS64_OPSW_logic(25).data_type = data_type.bool
 
-        ' Eight route rows follow this header, Route #1 to #8. The last two are addressed through
-        ' ConstNumberDCSLogic and ConstNumberDS64Logic rather than literals.
+        ' Eight route rows follow this header, Route #1 to #8.
         DS64_OPSW_logic(26).data_type = data_type.header
         DS64_OPSW_logic(26).description = "Routes"
 
@@ -825,14 +817,14 @@ Partial Public Class frmSettingsHW
         DS64_OPSW_logic(31).data_type = data_type.route
         DS64_OPSW_logic(31).description = "Route #5"
 
-        DS64_OPSW_logic(ConstNumberDCSLogic).data_type = data_type.route
-        DS64_OPSW_logic(ConstNumberDCSLogic).description = "Route #6"
+        DS64_OPSW_logic(32).data_type = data_type.route
+        DS64_OPSW_logic(32).description = "Route #6"
 
         DS64_OPSW_logic(33).data_type = data_type.route
         DS64_OPSW_logic(33).description = "Route #7"
 
-        DS64_OPSW_logic(ConstNumberDS64Logic).data_type = data_type.route
-        DS64_OPSW_logic(ConstNumberDS64Logic).description = "Route #8"
+        DS64_OPSW_logic(34).data_type = data_type.route
+        DS64_OPSW_logic(34).description = "Route #8"
 
         'put variables for PM
         'PM config to default
@@ -842,10 +834,9 @@ Partial Public Class frmSettingsHW
         PM_OPSW(0, 2).description = "Trip Current Setting (together with OPSW1/9)"
         PM_OPSW(0, 2).def = True
 
-        ' Sections repeat every eight switches. Sensitivity pairs are OpSw 3/5, 11/13, and 19 with
-        ' the ConstNumberOPSWDS64 slot, then 27/29. Only the second switch of each pair carries a
-        ' logic_number (4, 7, 10, 13). Auto-reversing sits on OpSw 6, the ConstNumberPMLogic slot,
-        ' 22 and 30.
+        ' Sections repeat every eight switches. Sensitivity pairs are OpSw 3/5, 11/13, 19/21 and
+        ' 27/29. Only the second switch of each pair carries a logic_number (4, 7, 10, 13).
+        ' Auto-reversing sits on OpSw 6, 14, 22 and 30.
         PM_OPSW(0, 3).description = "Section 1, Short Circuit Detection Sensitivity"
         PM_OPSW(0, 3).def = True
 
@@ -883,9 +874,9 @@ Partial Public Class frmSettingsHW
         PM_OPSW(0, 13).logic_number = 7
         PM_OPSW(0, 13).def = True
 
-        PM_OPSW(0, ConstNumberPMLogic).description = "Section 2, Auto-Reversing"
-        PM_OPSW(0, ConstNumberPMLogic).logic_number = 8
-        PM_OPSW(0, ConstNumberPMLogic).def = True
+        PM_OPSW(0, 14).description = "Section 2, Auto-Reversing"
+        PM_OPSW(0, 14).logic_number = 8
+        PM_OPSW(0, 14).def = True
 
         PM_OPSW(0, 15).description = ""
         PM_OPSW(0, 15).def = False
@@ -905,9 +896,9 @@ Partial Public Class frmSettingsHW
         PM_OPSW(0, 20).description = ""
         PM_OPSW(0, 20).def = False
 
-        PM_OPSW(0, ConstNumberOPSWDS64).description = "Section 3, Short Circuit Detection Sensitivity"
-        PM_OPSW(0, ConstNumberOPSWDS64).logic_number = 10
-        PM_OPSW(0, ConstNumberOPSWDS64).def = True
+        PM_OPSW(0, 21).description = "Section 3, Short Circuit Detection Sensitivity"
+        PM_OPSW(0, 21).logic_number = 10
+        PM_OPSW(0, 21).def = True
 
         PM_OPSW(0, 22).description = "Section 3, Auto-Reversing"
         PM_OPSW(0, 22).logic_number = 11
@@ -936,9 +927,8 @@ Partial Public Class frmSettingsHW
         PM_OPSW(0, 29).def = True
 
         PM_OPSW(0, 30).description = "Section 4, Auto-Reversing"
-        ' Section 4 auto-reversing points at the last PM logic row, the one addressed by
-        ' ConstNumberPMLogic.
-        PM_OPSW(0, 30).logic_number = ConstNumberPMLogic
+        ' Section 4 auto-reversing points at the last PM logic row, 14.
+        PM_OPSW(0, 30).logic_number = 14
         PM_OPSW(0, 30).def = True
 
         'put variable for PM logic
@@ -982,8 +972,8 @@ Partial Public Class frmSettingsHW
         PM_OPSW_logic(13).description = "Short Circuit Detection Sensitivity"
         PM_OPSW_logic(13).data_type = data_type.combobox
 
-        PM_OPSW_logic(ConstNumberPMLogic).description = "Auto-Reversing"
-        PM_OPSW_logic(ConstNumberPMLogic).data_type = data_type.bool
+        PM_OPSW_logic(14).description = "Auto-Reversing"
+        PM_OPSW_logic(14).data_type = data_type.bool
 
         'SE8 config into default
         SE_OPSW(0, 1).description = "SE8F mode operation"
@@ -1034,9 +1024,9 @@ Partial Public Class frmSettingsHW
         SE_OPSW(0, 13).def = True
         SE_OPSW(0, 13).logic_number = 9
 
-        SE_OPSW(0, ConstNumberPMLogic).description = "Enable SW command from LocoNet (not track packets)"
-        SE_OPSW(0, ConstNumberPMLogic).def = True
-        SE_OPSW(0, ConstNumberPMLogic).logic_number = 10
+        SE_OPSW(0, 14).description = "Enable SW command from LocoNet (not track packets)"
+        SE_OPSW(0, 14).def = True
+        SE_OPSW(0, 14).logic_number = 10
 
         SE_OPSW(0, 15).description = "Disable local switch toggle command"
         SE_OPSW(0, 15).def = True
@@ -1055,17 +1045,17 @@ Partial Public Class frmSettingsHW
 
         SE_OPSW(0, 19).description = "Next SW command sets semaphore control adr range"
         SE_OPSW(0, 19).def = True
-        ' This points at the SE logic row addressed by ConstNumberPMLogic, "Next SW command sets
-        ' semaphore control address range".
-        SE_OPSW(0, 19).logic_number = ConstNumberPMLogic
+        ' This points at SE logic row 14, "Next SW command sets semaphore control address
+        ' range".
+        SE_OPSW(0, 19).logic_number = 14
 
         SE_OPSW(0, 20).description = "Set factory DEFAULT settings, incl. address"
         SE_OPSW(0, 20).def = True
         SE_OPSW(0, 20).logic_number = 15
 
-        SE_OPSW(0, ConstNumberOPSWDS64).description = "Exercise Signal Head Pattern 1 (all heads)"
-        SE_OPSW(0, ConstNumberOPSWDS64).def = True
-        SE_OPSW(0, ConstNumberOPSWDS64).logic_number = 16
+        SE_OPSW(0, 21).description = "Exercise Signal Head Pattern 1 (all heads)"
+        SE_OPSW(0, 21).def = True
+        SE_OPSW(0, 21).logic_number = 16
 
         SE_OPSW(0, 22).description = ""
         SE_OPSW(0, 22).def = False
@@ -1134,8 +1124,8 @@ Partial Public Class frmSettingsHW
         SE_OPSW_logic(13).description = "Next SW command sets broadcast control address range"
         SE_OPSW_logic(13).data_type = data_type.bool
 
-        SE_OPSW_logic(ConstNumberPMLogic).description = "Next SW command sets semaphore control address range"
-        SE_OPSW_logic(ConstNumberPMLogic).data_type = data_type.bool
+        SE_OPSW_logic(14).description = "Next SW command sets semaphore control address range"
+        SE_OPSW_logic(14).data_type = data_type.bool
 
         SE_OPSW_logic(15).description = "Set factory DEFAULT settings"
         SE_OPSW_logic(15).data_type = data_type.bool

@@ -4,9 +4,7 @@ Partial Public Class frmSettingsHW
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' These values are used as switch numbers when the reply is decoded, e.g. ConstNumberPMLogic
-    ''' (14) for bit 32 of byte 4 and ConstNumberOPSWDCS (72) for bit 128 of byte 12. Changing one
-    ''' moves which switch that bit lands on.
+    ''' The number of the command station's option switches.
     ''' </summary>
     Private Const ConstNumberOPSWDCS As Integer = 72
 
@@ -198,9 +196,9 @@ Partial Public Class frmSettingsHW
                         DCS_OPSW(13).state = opsw_state.thrown
                     End If
                     If (i And 32) <> 0 Then
-                        DCS_OPSW(ConstNumberPMLogic).state = opsw_state.closed
+                        DCS_OPSW(14).state = opsw_state.closed
                     Else
-                        DCS_OPSW(ConstNumberPMLogic).state = opsw_state.thrown
+                        DCS_OPSW(14).state = opsw_state.thrown
                     End If
                     If (i And 64) <> 0 Then
                         DCS_OPSW(15).state = opsw_state.closed
@@ -234,9 +232,9 @@ Partial Public Class frmSettingsHW
                         DCS_OPSW(20).state = opsw_state.thrown
                     End If
                     If (i And 16) <> 0 Then
-                        DCS_OPSW(ConstNumberOPSWDS64).state = opsw_state.closed
+                        DCS_OPSW(21).state = opsw_state.closed
                     Else
-                        DCS_OPSW(ConstNumberOPSWDS64).state = opsw_state.thrown
+                        DCS_OPSW(21).state = opsw_state.thrown
                     End If
                     If (i And 32) <> 0 Then
                         DCS_OPSW(22).state = opsw_state.closed
@@ -290,9 +288,9 @@ Partial Public Class frmSettingsHW
                         DCS_OPSW(31).state = opsw_state.thrown
                     End If
                     If (i And 128) <> 0 Then
-                        DCS_OPSW(ConstNumberDCSLogic).state = opsw_state.closed
+                        DCS_OPSW(32).state = opsw_state.closed
                     Else
-                        DCS_OPSW(ConstNumberDCSLogic).state = opsw_state.thrown
+                        DCS_OPSW(32).state = opsw_state.thrown
                     End If
                     ' Byte 7 is not read. Switches 33 to 40 come from byte 8, so bytes 3 to 6 and
                     ' 8 to 12 cover all 72 switches.
@@ -303,9 +301,9 @@ Partial Public Class frmSettingsHW
                         DCS_OPSW(33).state = opsw_state.thrown
                     End If
                     If (i And 2) <> 0 Then
-                        DCS_OPSW(ConstNumberDS64Logic).state = opsw_state.closed
+                        DCS_OPSW(34).state = opsw_state.closed
                     Else
-                        DCS_OPSW(ConstNumberDS64Logic).state = opsw_state.thrown
+                        DCS_OPSW(34).state = opsw_state.thrown
                     End If
                     If (i And 4) <> 0 Then
                         DCS_OPSW(35).state = opsw_state.closed
@@ -359,9 +357,9 @@ Partial Public Class frmSettingsHW
                         DCS_OPSW(44).state = opsw_state.thrown
                     End If
                     If (i And 16) <> 0 Then
-                        DCS_OPSW(ConstNumberOPSWBDL).state = opsw_state.closed
+                        DCS_OPSW(45).state = opsw_state.closed
                     Else
-                        DCS_OPSW(ConstNumberOPSWBDL).state = opsw_state.thrown
+                        DCS_OPSW(45).state = opsw_state.thrown
                     End If
                     If (i And 32) <> 0 Then
                         DCS_OPSW(46).state = opsw_state.closed
@@ -497,9 +495,9 @@ Partial Public Class frmSettingsHW
                         DCS_OPSW(71).state = opsw_state.thrown
                     End If
                     If (i And 128) <> 0 Then
-                        DCS_OPSW(ConstNumberOPSWDCS).state = opsw_state.closed
+                        DCS_OPSW(72).state = opsw_state.closed
                     Else
-                        DCS_OPSW(ConstNumberOPSWDCS).state = opsw_state.thrown
+                        DCS_OPSW(72).state = opsw_state.thrown
                     End If
                     ' command_station and DCS_opsw_load run after every state is decoded. The grid
                     ' is rebuilt from scratch before any values are written into it.

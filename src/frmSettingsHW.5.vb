@@ -98,22 +98,22 @@ Partial Public Class frmSettingsHW
                 If opsw_logic = DCS100Purge And cmd_type = "DCS100" Or opsw_logic = DCS50Purge And cmd_type = "DCS50" Then
                     rg = DCS_grid.GetCellRange(DCS_OPSW_logic(opsw_logic).grid_line, 2)
                     rg.Style = cs_DCSPurge
-                    ' ConstNumberPMLogic is 14, so this reads switches 13, 14 and 15. With 14
-                    ' thrown, 13 picks 200 or 600 seconds and 15 closed adds the forced speed 0.
+                    ' This reads switches 13, 14 and 15. With 14 thrown, 13 picks 200 or 600
+                    ' seconds and 15 closed adds the forced speed 0.
                     ' With 14 closed the result is Disabled whatever 13 and 15 are.
-                    If DCS_OPSW(13).state = opsw_state.thrown And DCS_OPSW(ConstNumberPMLogic).state = opsw_state.thrown And DCS_OPSW(15).state = opsw_state.thrown Then
+                    If DCS_OPSW(13).state = opsw_state.thrown And DCS_OPSW(14).state = opsw_state.thrown And DCS_OPSW(15).state = opsw_state.thrown Then
                         DCS_grid.Item(DCS_OPSW_logic(opsw_logic).grid_line, 2) = "200 seconds"
                     End If
-                    If DCS_OPSW(13).state = opsw_state.thrown And DCS_OPSW(ConstNumberPMLogic).state = opsw_state.thrown And DCS_OPSW(15).state = opsw_state.closed Then
+                    If DCS_OPSW(13).state = opsw_state.thrown And DCS_OPSW(14).state = opsw_state.thrown And DCS_OPSW(15).state = opsw_state.closed Then
                         DCS_grid.Item(DCS_OPSW_logic(opsw_logic).grid_line, 2) = "200 seconds, force speed to 0"
                     End If
-                    If DCS_OPSW(13).state = opsw_state.closed And DCS_OPSW(ConstNumberPMLogic).state = opsw_state.thrown And DCS_OPSW(15).state = opsw_state.thrown Then
+                    If DCS_OPSW(13).state = opsw_state.closed And DCS_OPSW(14).state = opsw_state.thrown And DCS_OPSW(15).state = opsw_state.thrown Then
                         DCS_grid.Item(DCS_OPSW_logic(opsw_logic).grid_line, 2) = "600 seconds"
                     End If
-                    If DCS_OPSW(13).state = opsw_state.closed And DCS_OPSW(ConstNumberPMLogic).state = opsw_state.thrown And DCS_OPSW(15).state = opsw_state.closed Then
+                    If DCS_OPSW(13).state = opsw_state.closed And DCS_OPSW(14).state = opsw_state.thrown And DCS_OPSW(15).state = opsw_state.closed Then
                         DCS_grid.Item(DCS_OPSW_logic(opsw_logic).grid_line, 2) = "600 seconds, force speed to 0"
                     End If
-                    If DCS_OPSW(ConstNumberPMLogic).state = opsw_state.closed Then
+                    If DCS_OPSW(14).state = opsw_state.closed Then
                         DCS_grid.Item(DCS_OPSW_logic(opsw_logic).grid_line, 2) = "Disabled"
                     End If
                 Else
@@ -132,15 +132,15 @@ Partial Public Class frmSettingsHW
                 rg.Style = cs_DCSPurge
                 ' Same switches 13 to 15 as the DCS purge, but only the combinations with 15
                 ' thrown map to a time.
-                If DCS_OPSW(13).state = opsw_state.thrown And DCS_OPSW(ConstNumberPMLogic).state = opsw_state.thrown And DCS_OPSW(15).state = opsw_state.thrown Then
+                If DCS_OPSW(13).state = opsw_state.thrown And DCS_OPSW(14).state = opsw_state.thrown And DCS_OPSW(15).state = opsw_state.thrown Then
                     DCS_grid.Item(DCS_OPSW_logic(opsw_logic).grid_line, 2) = "200 seconds"
                 End If
 
-                If DCS_OPSW(13).state = opsw_state.closed And DCS_OPSW(ConstNumberPMLogic).state = opsw_state.thrown And DCS_OPSW(15).state = opsw_state.thrown Then
+                If DCS_OPSW(13).state = opsw_state.closed And DCS_OPSW(14).state = opsw_state.thrown And DCS_OPSW(15).state = opsw_state.thrown Then
                     DCS_grid.Item(DCS_OPSW_logic(opsw_logic).grid_line, 2) = "600 seconds"
                 End If
 
-                If DCS_OPSW(ConstNumberPMLogic).state = opsw_state.closed Then
+                If DCS_OPSW(14).state = opsw_state.closed Then
                     DCS_grid.Item(DCS_OPSW_logic(opsw_logic).grid_line, 2) = "Disabled"
                 End If
 
@@ -149,24 +149,24 @@ Partial Public Class frmSettingsHW
                 If opsw_logic = DCS100New And cmd_type = "DCS100" Or opsw_logic = DCS50New And cmd_type = "DCS50" Then
                     rg = DCS_grid.GetCellRange(DCS_OPSW_logic(opsw_logic).grid_line, 2)
                     rg.Style = cs_DCSsteps
-                    ' ConstNumberOPSWDS64 is 21, so switches 21, 22 and 23 pick the step mode.
+                    ' Switches 21, 22 and 23 pick the step mode.
                     ' Example: 21 closed, 22 closed, 23 thrown gives "28 step".
-                    If DCS_OPSW(ConstNumberOPSWDS64).state = opsw_state.thrown And DCS_OPSW(22).state = opsw_state.thrown And DCS_OPSW(23).state = opsw_state.thrown Then
+                    If DCS_OPSW(21).state = opsw_state.thrown And DCS_OPSW(22).state = opsw_state.thrown And DCS_OPSW(23).state = opsw_state.thrown Then
                         DCS_grid.Item(DCS_OPSW_logic(opsw_logic).grid_line, 2) = "128 step"
                     End If
-                    If DCS_OPSW(ConstNumberOPSWDS64).state = opsw_state.thrown And DCS_OPSW(22).state = opsw_state.thrown And DCS_OPSW(23).state = opsw_state.closed Then
+                    If DCS_OPSW(21).state = opsw_state.thrown And DCS_OPSW(22).state = opsw_state.thrown And DCS_OPSW(23).state = opsw_state.closed Then
                         DCS_grid.Item(DCS_OPSW_logic(opsw_logic).grid_line, 2) = "128 step FX"
                     End If
-                    If DCS_OPSW(ConstNumberOPSWDS64).state = opsw_state.thrown And DCS_OPSW(22).state = opsw_state.closed And DCS_OPSW(23).state = opsw_state.thrown Then
+                    If DCS_OPSW(21).state = opsw_state.thrown And DCS_OPSW(22).state = opsw_state.closed And DCS_OPSW(23).state = opsw_state.thrown Then
                         DCS_grid.Item(DCS_OPSW_logic(opsw_logic).grid_line, 2) = "Motorola Trinary"
                     End If
-                    If DCS_OPSW(ConstNumberOPSWDS64).state = opsw_state.closed And DCS_OPSW(22).state = opsw_state.thrown And DCS_OPSW(23).state = opsw_state.thrown Then
+                    If DCS_OPSW(21).state = opsw_state.closed And DCS_OPSW(22).state = opsw_state.thrown And DCS_OPSW(23).state = opsw_state.thrown Then
                         DCS_grid.Item(DCS_OPSW_logic(opsw_logic).grid_line, 2) = "14 step"
                     End If
-                    If DCS_OPSW(ConstNumberOPSWDS64).state = opsw_state.closed And DCS_OPSW(22).state = opsw_state.closed And DCS_OPSW(23).state = opsw_state.thrown Then
+                    If DCS_OPSW(21).state = opsw_state.closed And DCS_OPSW(22).state = opsw_state.closed And DCS_OPSW(23).state = opsw_state.thrown Then
                         DCS_grid.Item(DCS_OPSW_logic(opsw_logic).grid_line, 2) = "28 step"
                     End If
-                    If DCS_OPSW(ConstNumberOPSWDS64).state = opsw_state.closed And DCS_OPSW(22).state = opsw_state.closed And DCS_OPSW(23).state = opsw_state.closed Then
+                    If DCS_OPSW(21).state = opsw_state.closed And DCS_OPSW(22).state = opsw_state.closed And DCS_OPSW(23).state = opsw_state.closed Then
                         DCS_grid.Item(DCS_OPSW_logic(opsw_logic).grid_line, 2) = "28 step FX"
                     End If
                 Else
@@ -185,13 +185,13 @@ Partial Public Class frmSettingsHW
                 rg.Style = cs_DCSsteps
                 ' LocoPS maps the same switches differently: 21 thrown, 22 closed, 23 thrown reads
                 ' "28 step" here but "Motorola Trinary" on a DCS.
-                If DCS_OPSW(ConstNumberOPSWDS64).state = opsw_state.thrown And DCS_OPSW(22).state = opsw_state.thrown And DCS_OPSW(23).state = opsw_state.thrown Then
+                If DCS_OPSW(21).state = opsw_state.thrown And DCS_OPSW(22).state = opsw_state.thrown And DCS_OPSW(23).state = opsw_state.thrown Then
                     DCS_grid.Item(DCS_OPSW_logic(opsw_logic).grid_line, 2) = "128 step"
                 End If
-                If DCS_OPSW(ConstNumberOPSWDS64).state = opsw_state.closed And DCS_OPSW(22).state = opsw_state.thrown And DCS_OPSW(23).state = opsw_state.thrown Then
+                If DCS_OPSW(21).state = opsw_state.closed And DCS_OPSW(22).state = opsw_state.thrown And DCS_OPSW(23).state = opsw_state.thrown Then
                     DCS_grid.Item(DCS_OPSW_logic(opsw_logic).grid_line, 2) = "14 step"
                 End If
-                If DCS_OPSW(ConstNumberOPSWDS64).state = opsw_state.thrown And DCS_OPSW(22).state = opsw_state.closed And DCS_OPSW(23).state = opsw_state.thrown Then
+                If DCS_OPSW(21).state = opsw_state.thrown And DCS_OPSW(22).state = opsw_state.closed And DCS_OPSW(23).state = opsw_state.thrown Then
                     DCS_grid.Item(DCS_OPSW_logic(opsw_logic).grid_line, 2) = "28 step"
                 End If
 
@@ -199,20 +199,20 @@ Partial Public Class frmSettingsHW
                 If opsw_logic = DCS100power And cmd_type = "DCS100" Or opsw_logic = DCS50power And cmd_type = "DCS50" Then
                     rg = DCS_grid.GetCellRange(DCS_OPSW_logic(opsw_logic).grid_line, 2)
                     rg.Style = cs_DCSPower
-                    ' ConstNumberDS64Logic is 34, so switches 33 and 34 pick one of four power-on
+                    ' Switches 33 and 34 pick one of four power-on
                     ' labels, and each pair matches exactly one If. The label with the trailing
                     ' underscore and the one without are distinct strings for different switch
                     ' pairs.
-                    If DCS_OPSW(33).state = opsw_state.closed And DCS_OPSW(ConstNumberDS64Logic).state = opsw_state.thrown Then
+                    If DCS_OPSW(33).state = opsw_state.closed And DCS_OPSW(34).state = opsw_state.thrown Then
                         DCS_grid.Item(DCS_OPSW_logic(opsw_logic).grid_line, 2) = "Restore to prior state"
                     End If
-                    If DCS_OPSW(33).state = opsw_state.thrown And DCS_OPSW(ConstNumberDS64Logic).state = opsw_state.closed Then
+                    If DCS_OPSW(33).state = opsw_state.thrown And DCS_OPSW(34).state = opsw_state.closed Then
                         DCS_grid.Item(DCS_OPSW_logic(opsw_logic).grid_line, 2) = "Set to run state_"
                     End If
-                    If DCS_OPSW(33).state = opsw_state.thrown And DCS_OPSW(ConstNumberDS64Logic).state = opsw_state.thrown Then
+                    If DCS_OPSW(33).state = opsw_state.thrown And DCS_OPSW(34).state = opsw_state.thrown Then
                         DCS_grid.Item(DCS_OPSW_logic(opsw_logic).grid_line, 2) = "Default"
                     End If
-                    If DCS_OPSW(33).state = opsw_state.closed And DCS_OPSW(ConstNumberDS64Logic).state = opsw_state.closed Then
+                    If DCS_OPSW(33).state = opsw_state.closed And DCS_OPSW(34).state = opsw_state.closed Then
                         DCS_grid.Item(DCS_OPSW_logic(opsw_logic).grid_line, 2) = "Set to run state"
                     End If
                 Else
@@ -229,16 +229,16 @@ Partial Public Class frmSettingsHW
             Case LocoPSPower
                 rg = DCS_grid.GetCellRange(DCS_OPSW_logic(opsw_logic).grid_line, 2)
                 rg.Style = cs_DCSPower
-                If DCS_OPSW(33).state = opsw_state.closed And DCS_OPSW(ConstNumberDS64Logic).state = opsw_state.thrown Then
+                If DCS_OPSW(33).state = opsw_state.closed And DCS_OPSW(34).state = opsw_state.thrown Then
                     DCS_grid.Item(DCS_OPSW_logic(opsw_logic).grid_line, 2) = "Restore to prior state"
                 End If
-                If DCS_OPSW(33).state = opsw_state.thrown And DCS_OPSW(ConstNumberDS64Logic).state = opsw_state.closed Then
+                If DCS_OPSW(33).state = opsw_state.thrown And DCS_OPSW(34).state = opsw_state.closed Then
                     DCS_grid.Item(DCS_OPSW_logic(opsw_logic).grid_line, 2) = "Set to run state_"
                 End If
-                If DCS_OPSW(33).state = opsw_state.thrown And DCS_OPSW(ConstNumberDS64Logic).state = opsw_state.thrown Then
+                If DCS_OPSW(33).state = opsw_state.thrown And DCS_OPSW(34).state = opsw_state.thrown Then
                     DCS_grid.Item(DCS_OPSW_logic(opsw_logic).grid_line, 2) = "Default"
                 End If
-                If DCS_OPSW(33).state = opsw_state.closed And DCS_OPSW(ConstNumberDS64Logic).state = opsw_state.closed Then
+                If DCS_OPSW(33).state = opsw_state.closed And DCS_OPSW(34).state = opsw_state.closed Then
                     DCS_grid.Item(DCS_OPSW_logic(opsw_logic).grid_line, 2) = "Set to run state"
                 End If
 

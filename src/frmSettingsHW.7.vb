@@ -197,8 +197,7 @@ Partial Public Class frmSettingsHW
                                     End If
                                 Else
                                     ' Route rows are 28 + route: indices 16 to 19 go to row 29,
-                                    ' and so on up to indices 44 to 47 on row 36. The two
-                                    ' constants here serve only as the numbers 32 and 34.
+                                    ' and so on up to indices 44 to 47 on row 36.
                                     If DS64Index >= 16 And DS64Index <= 19 Then
                                         grid_row = 29
                                     End If
@@ -209,13 +208,13 @@ Partial Public Class frmSettingsHW
                                         grid_row = 31
                                     End If
                                     If DS64Index >= 28 And DS64Index <= 31 Then
-                                        grid_row = ConstNumberDCSLogic
+                                        grid_row = 32
                                     End If
-                                    If DS64Index >= ConstNumberDCSLogic And DS64Index <= 35 Then
+                                    If DS64Index >= 32 And DS64Index <= 35 Then
                                         grid_row = 33
                                     End If
                                     If DS64Index >= 36 And DS64Index <= 39 Then
-                                        grid_row = ConstNumberDS64Logic
+                                        grid_row = 34
                                     End If
                                     If DS64Index >= 40 And DS64Index <= 43 Then
                                         grid_row = 35
@@ -316,7 +315,7 @@ Partial Public Class frmSettingsHW
                                 ' both are incremented before the first send.
                                 DS64Setting = True
                                 DS64Sequence = -1
-                                DS64OPSW = ConstNumberDCSLogic
+                                DS64OPSW = 32
                             Else
                                 ' No index is left, so index mode ends. The plain OPSW scan
                                 ' resumes from the saved board and OPSW with the action that was
@@ -495,7 +494,7 @@ Partial Public Class frmSettingsHW
                             DS64Setting = True
                             DS64ModeDone = False
                             DS64Sequence = -1
-                            DS64OPSW = ConstNumberDCSLogic
+                            DS64OPSW = 32
                             ' The route-time notice is shown once per session. The fact that it
                             ' was shown is recorded under the current user's registry key.
                             If DS64FirstTime = False Then
@@ -563,7 +562,7 @@ Partial Public Class frmSettingsHW
                                     Next
 
                                     If DS64Index > 2 Then
-                                        DS64Res(ConstNumberOPSWBDL) = 1
+                                        DS64Res(45) = 1
                                         DS64Res(61) = 1
                                     End If
 

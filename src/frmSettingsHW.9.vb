@@ -112,7 +112,7 @@ Partial Public Class frmSettingsHW
                         End Select
                     End If
                     ' Startup
-                    If loopnumber = ConstNumberPMLogic Then
+                    If loopnumber = 14 Then
                         cr_changed.Style = cs_DS64comboStartupChanged
                         DS64_OPSW(col - 1, 8).modified = True
                         Select Case CStr(DS64_Grid(row, col))
@@ -136,14 +136,12 @@ Partial Public Class frmSettingsHW
                     ' Priority
                     If loopnumber = 23 Then
                         cr_changed.Style = cs_DS64comboPriorityChanged
-                        ' ConstNumberPMLogic is used here as switch index 14, not as a logic line
-                        ' number. Changing that constant would also move the priority switch.
-                        DS64_OPSW(col - 1, ConstNumberPMLogic).modified = True
+                        DS64_OPSW(col - 1, 14).modified = True
                         Select Case CStr(DS64_Grid(row, col))
                             Case "Loconet"
-                                DS64_OPSW(col - 1, ConstNumberPMLogic).state = opsw_state.thrown
+                                DS64_OPSW(col - 1, 14).state = opsw_state.thrown
                             Case "Track"
-                                DS64_OPSW(col - 1, ConstNumberPMLogic).state = opsw_state.closed
+                                DS64_OPSW(col - 1, 14).state = opsw_state.closed
                         End Select
                     End If
                 End If ' logic state = combobox
@@ -164,12 +162,12 @@ Partial Public Class frmSettingsHW
             ' Feedback Message
             If loopnumber = 17 Then
                 cr_changed.Style = cs_DS64comboMsgChanged
-                DS64_OPSW(col - 1, ConstNumberOPSWDS64).modified = True
+                DS64_OPSW(col - 1, 21).modified = True
                 Select Case CStr(DS64_Grid(row, col))
                     Case "B1"
-                        DS64_OPSW(col - 1, ConstNumberOPSWDS64).state = opsw_state.closed
+                        DS64_OPSW(col - 1, 21).state = opsw_state.closed
                     Case "B2"
-                        DS64_OPSW(col - 1, ConstNumberOPSWDS64).state = opsw_state.thrown
+                        DS64_OPSW(col - 1, 21).state = opsw_state.thrown
                 End Select
             End If
             ' Time

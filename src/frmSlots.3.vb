@@ -362,7 +362,7 @@ Partial Public Class frmSlots
 		Me.Label_BDL_Messages.Location = New System.Drawing.Point(16, 128)
 		Me.Label_BDL_Messages.Name = "Label_BDL_Messages"
 		Me.Label_BDL_Messages.RightToLeft = System.Windows.Forms.RightToLeft.No
-		Me.Label_BDL_Messages.Size = New System.Drawing.Size(ConstNumberOPSWDCS, 32)
+		Me.Label_BDL_Messages.Size = New System.Drawing.Size(72, 32)
 		Me.Label_BDL_Messages.TabIndex = 83
 		Me.Label_BDL_Messages.Text = "#Slot relevant Messages"
 		Me.Label_BDL_Messages.TextAlign = System.Drawing.ContentAlignment.MiddleRight
@@ -461,7 +461,7 @@ Partial Public Class frmSlots
 		'GroupBox2
 		'
 		Me.GroupBox2.Controls.Add(Me.ComboBoxSort)
-		Me.GroupBox2.Location = New System.Drawing.Point(8, ConstNumberOPSWDCS)
+		Me.GroupBox2.Location = New System.Drawing.Point(8, 72)
 		Me.GroupBox2.Name = "GroupBox2"
 		Me.GroupBox2.Size = New System.Drawing.Size(112, 48)
 		Me.GroupBox2.TabIndex = 89
@@ -611,7 +611,7 @@ Partial Public Class frmSlots
 		Me.Label_active_slots.Location = New System.Drawing.Point(16, 16)
 		Me.Label_active_slots.Name = "Label_active_slots"
 		Me.Label_active_slots.RightToLeft = System.Windows.Forms.RightToLeft.No
-		Me.Label_active_slots.Size = New System.Drawing.Size(ConstNumberOPSWDCS, 24)
+		Me.Label_active_slots.Size = New System.Drawing.Size(72, 24)
 		Me.Label_active_slots.TabIndex = 85
 		Me.Label_active_slots.Text = "Active Slots#"
 		Me.Label_active_slots.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
