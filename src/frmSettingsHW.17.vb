@@ -14,7 +14,7 @@ Partial Public Class frmSettingsHW
     ''' </summary>
     Public Sub Packetds64(ByVal objPacket As RRAutoLib.Loconet.Packet)
         Select Case objPacket.OpCode
-            Case ConstNumberPMLogic
+            Case RRAutoLib.Loconet.OpCodes.LONG_ACK
                 Dim tmp_str As String
                 Dim idx As Integer
                 Dim idx2 As Integer

@@ -293,7 +293,7 @@ Partial Public Class frmSettingsHW
         OpCode = objPacket.OpCode
 
         Select Case OpCode
-            Case ConstNumberPMLogic
+            Case OpCodes.LONG_ACK
 
                 Dim response As Loconet.PkLongAck
                 response = objPacket

@@ -79,7 +79,7 @@ Partial Public Class frmSettingsHW
 
         ' Only long acknowledgements are handled. The opcode test guards the conversion to
         ' PkLongAck below.
-        If objPacket.OpCode = ConstNumberPMLogic Then
+        If objPacket.OpCode = OpCodes.LONG_ACK Then
             objLongAck = objPacket
             If debug Then
                 Dim str As String = "DS64 response received"
@@ -635,7 +635,7 @@ Partial Public Class frmSettingsHW
         Dim result_hs_s1 As String = ""
         Dim result_hs_s2 As String = ""
 
-        If objPacket.OpCode = ConstNumberPMLogic Then
+        If objPacket.OpCode = OpCodes.LONG_ACK Then
             objLongAck = objPacket
             If debug Then
                 Dim str As String = "SE response received"

@@ -20,7 +20,7 @@ Partial Public Class frmSettingsHW
         Dim log_data As String = ""
         Dim log_msg As String = ""
         Select Case objPacket.OpCode
-            Case ConstNumberPMLogic
+            Case OpCodes.LONG_ACK
                 OPC_LONG_ACK = objPacket
                 If debug Then
                     log_message("PM response received")
