@@ -122,10 +122,7 @@ Partial Public Class frmSettingsHW
             For Y = 1 To Number_of_BDL 'loop for every board
                 val = regKey.GetValue("BDL" & bdl_boards(Y).number)
                 If val Is Nothing Then
-                    For X = 1 To ConstNumberOPSWBDL
-                        BDL_OPSW_default(Y, X).state = BDL_OPSW(Y, X).state
-                        BDL_OPSW_default(Y, X).modified = False
-                    Next X
+                    keep_states_as_defaults(BDL_OPSW, BDL_OPSW_default, Y)
                     Continue For
                 End If
                 For X = 1 To ConstNumberOPSWBDL 'loop for every opsw

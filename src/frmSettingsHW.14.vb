@@ -89,12 +89,8 @@ Partial Public Class frmSettingsHW
                 PM_Grid.Redraw = False
                 For BoardCounter = 1 To Number_of_PM
                     Value = rk.GetValue("PM" & pm_boards(BoardCounter).number)
-                    ' A board added after the defaults were saved keeps its own states as defaults.
                     If Value = "" Then
-                        For Querycounter = 1 To 30
-                            PM_OPSW_default(BoardCounter, Querycounter).state = PM_OPSW(BoardCounter, Querycounter).state
-                            PM_OPSW_default(BoardCounter, Querycounter).modified = False
-                        Next
+                        keep_states_as_defaults(PM_OPSW, PM_OPSW_default, BoardCounter)
                         Continue For
                     End If
                     For Querycounter = 1 To 30
@@ -509,12 +505,8 @@ Finish:
                 SE_Grid.Redraw = False
                 For BoardCounter = 1 To Number_of_SE
                     Value = rk.GetValue("SE" & se_boards(BoardCounter).number)
-                    ' A board added after the defaults were saved keeps its own states as defaults.
                     If Value = "" Then
-                        For Querycounter = 1 To 30
-                            SE_OPSW_default(BoardCounter, Querycounter).state = SE_OPSW(BoardCounter, Querycounter).state
-                            SE_OPSW_default(BoardCounter, Querycounter).modified = False
-                        Next
+                        keep_states_as_defaults(SE_OPSW, SE_OPSW_default, BoardCounter)
                         Continue For
                     End If
                     For Querycounter = 1 To 30

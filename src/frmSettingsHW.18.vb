@@ -154,6 +154,17 @@ Partial Public Class frmSettingsHW
     End Sub
 
     ''' <summary>
+    ''' Board b has no saved defaults (it was added after they were saved): its own states of
+    ''' switch table a become its defaults in d, none of them differing.
+    ''' </summary>
+    Private Sub keep_states_as_defaults(ByVal a(,) As opsw, ByVal d(,) As opsw, ByVal b As Integer)
+        For k As Integer = 1 To UBound(a, 2)
+            d(b, k).state = a(b, k).state
+            d(b, k).modified = False
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Style of PM or SE Easy-View row z: kind 0 plain, 1 changed, 2 default.
     ''' </summary>
     Private Function logic_style(ByVal se As Boolean, ByVal z As Integer, ByVal kind As Integer) As C1.Win.C1FlexGrid.CellStyle
