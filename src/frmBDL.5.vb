@@ -125,7 +125,7 @@ Partial Public Class frmBDL
         ' replaced by 1.
         Dim rate As Double
         If Not Double.TryParse(TextBoxMsg_sec.Text, rate) Then Exit Sub
-        If CType(TextBoxMsg_sec.Text, Double) > 1000 Or CType(TextBoxMsg_sec.Text, Double) < 1 Then
+        If rate > 1000 Or rate < 1 Then
             MessageBox.Show("Number of Messages/second must be between 1 and 1000", "Number of Messages/second", MessageBoxButtons.OK, MessageBoxIcon.Error)
             TextBoxMsg_sec.Text = 1
         End If
