@@ -16,7 +16,8 @@ Public Class frmDCCViewer
 
     ''' <summary>
     ''' These bounds cap the number of distinct addresses that get a table slot, 300 accessories and
-    ''' 130 locomotives. They also size the highlight countdown arrays.
+    ''' 130 locomotives; messages for any further address are dropped. They also size the highlight
+    ''' countdown arrays.
     ''' </summary>
     Public Const SwitchArrNum As Short = 300 'ab 10.05.07
     Public Const LokArrNum As Short = 130 'ab 10.05.07
@@ -279,7 +280,7 @@ Public Class frmDCCViewer
             adrLok_dcc(myCounter).display = 0
         Next
 
-        For myCounter = 1 To 999
+        For myCounter = 1 To 9999
             adrSwitch_dcc(myCounter).data = 0
             adrSwitch_dcc(myCounter).display = 0
         Next
@@ -451,6 +452,7 @@ Public Class frmDCCViewer
 
                 Case DCCOpCode.Speed
                     If adrLok_dcc(DCCMsg.adr).data = 0 Then
+                        If adrLokMasterIndex = LokArrNum Then Exit Sub
                         adrLokMasterIndex += 1
                         adrLokIndex = adrLokMasterIndex
                         adrLok_dcc(DCCMsg.adr).data = adrLokIndex
@@ -495,6 +497,7 @@ Public Class frmDCCViewer
 
                 Case DCCOpCode.FunctionF0F4
                     If adrLok_dcc(DCCMsg.adr).data = 0 Then
+                        If adrLokMasterIndex = LokArrNum Then Exit Sub
                         adrLokMasterIndex += 1
                         adrLokIndex = adrLokMasterIndex
                         adrLok_dcc(DCCMsg.adr).data = adrLokIndex
@@ -530,6 +533,7 @@ Public Class frmDCCViewer
 
                 Case DCCOpCode.FunctionF5F8
                     If adrLok_dcc(DCCMsg.adr).data = 0 Then
+                        If adrLokMasterIndex = LokArrNum Then Exit Sub
                         adrLokMasterIndex += 1
                         adrLokIndex = adrLokMasterIndex
                         adrLok_dcc(DCCMsg.adr).data = adrLokIndex
@@ -564,6 +568,7 @@ Public Class frmDCCViewer
 
                 Case DCCOpCode.FunctionF9F12
                     If adrLok_dcc(DCCMsg.adr).data = 0 Then
+                        If adrLokMasterIndex = LokArrNum Then Exit Sub
                         adrLokMasterIndex += 1
                         adrLokIndex = adrLokMasterIndex
                         adrLok_dcc(DCCMsg.adr).data = adrLokIndex
@@ -600,6 +605,7 @@ Public Class frmDCCViewer
                 ' stored and listed.
                 Case DCCOpCode.Accessory
                     If adrSwitch_dcc(DCCMsg.adr).data = 0 Then
+                        If adrSwitchMasterIndex = SwitchArrNum Then Exit Sub
                         adrSwitchMasterIndex = adrSwitchMasterIndex + 1 '04.06.07
                         adrSwitchIndex = adrSwitchMasterIndex '04.06.07
                         adrSwitch_dcc(DCCMsg.adr).data = adrSwitchIndex '04.06.07
@@ -1132,7 +1138,7 @@ L1:
             adrLok_dcc(myCounter).display = 0
         Next
 
-        For myCounter = 1 To 999
+        For myCounter = 1 To 9999
             adrSwitch_dcc(myCounter).data = 0
             adrSwitch_dcc(myCounter).display = 0
         Next

@@ -29,6 +29,21 @@ Public Class DccTests
             Assert.Equal("Switch: Left   Act: On", viewer.DCCList.GetItemText(2, 4))
             Assert.Equal(New Object() {3, " 42", "128", "FWD", True, False, False, True, False},
                          Array.ConvertAll(Of Integer, Object)(New Integer() {0, 1, 2, 3, 4, 5, 6, 7, 8}, Function(col) viewer.LokGrid(1, col)))
+            ' Clear All forgets an accessory address above 999 too, so when it comes again it gets a new row.
+            tester.SendText("ADR=1500 CMD=Accessry VAL=Left          ACT=On" & vbCrLf)
+            LoconetBus.Pump(500)
+            viewer.MenuItemClearAll.PerformClick()
+            tester.SendText("ADR=1500 CMD=Accessry VAL=Left          ACT=On" & vbCrLf)
+            LoconetBus.Pump(500)
+            Assert.Equal(1500, CInt(viewer.SwitchGrid(1, 0)))
+            ' Past 130 locomotive and 300 accessory addresses, messages for further addresses are dropped.
+            For adr As Integer = 1 To 301
+                tester.SendText(If(adr <= 131, "ADR=" & adr.ToString("0000") & " CMD=Speed    STP=128   DIR=FWD SPD=0042" & vbCrLf, "") &
+                                "ADR=" & (adr + 1500).ToString("0000") & " CMD=Accessry VAL=Left          ACT=On" & vbCrLf)
+            Next
+            LoconetBus.Pump(2000)
+            Assert.Equal(131, viewer.LokGrid.Rows.Count)
+            Assert.Equal(301, viewer.SwitchGrid.Rows.Count)
             viewer.Close()
             main.Close()
         End Using
