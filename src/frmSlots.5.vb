@@ -632,10 +632,11 @@ Partial Public Class frmSlots
 
             ' An immediate packet carries no slot number. The slot is found by scanning rows from
             ' 1 for the first whose column 2 equals ImBytes(1); column 0 of that row holds the
-            ' slot number.
-            While SlotGrid(i, 2) <> pk.ImBytes(1)
+            ' slot number. A packet for an address in no row is left unrecorded.
+            While i < SlotGrid.Rows.Count AndAlso SlotGrid(i, 2) <> pk.ImBytes(1)
                 i = i + 1
             End While
+            If i = SlotGrid.Rows.Count Then Exit Select
 
             slot_number = SlotGrid(i, 0)
             slot_nr_counter = slots_msg(slot_number, 0).counter + 1

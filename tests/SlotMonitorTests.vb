@@ -49,9 +49,13 @@ Public Class SlotMonitorTests
             Assert.Equal(3, CInt(slots.SlotGrid(row, 2)))
             Assert.Equal("7/Big Boy", slots.SlotGrid(row, 3))
             Assert.Equal(10, CInt(slots.SlotGrid(row, 4)))
+            ' An immediate packet for address 9, which no slot holds, is counted and passed over.
+            Dim count As Integer = CInt(slots.TextBoxSlot_Messages.Text)
+            bus.Send("ED 0B 7F 24 00 09 21 00 00 00")
             bus.Send("A0 05 20")
             bus.Send("A1 05 10")
             LoconetBus.Pump(500)
+            Assert.Equal(count + 3, CInt(slots.TextBoxSlot_Messages.Text))
             Assert.Equal(32, CInt(slots.SlotGrid(row, 4)))
             Assert.Equal(True, slots.SlotGrid(row, 7))
             ' Slot 6 turns to reverse, then slot 5 gets F5 on: slot 5 keeps its own direction.
