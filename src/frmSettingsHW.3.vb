@@ -14,11 +14,14 @@ Partial Public Class frmSettingsHW
     ''' Fills both option switch tables for one command station model: the grouped rows in
     ''' DCS_OPSW_logic and the raw switches in DCS_OPSW. Only "DCS50", "LocoPS", "DB150" and
     ''' "DCS100" match a case. Any other string matches nothing, so the tables, cmd_type and
-    ''' NumberDCSLogic keep what an earlier call left. Nothing is cleared first, so any field a case
-    ''' does not write keeps its previous value. That includes logic_number on switches this model
-    ''' leaves unlinked.
+    ''' NumberDCSLogic keep what an earlier call left. Only logic_number is cleared first, so a
+    ''' switch this model leaves unlinked has no row; any other field a case does not write keeps
+    ''' its previous value.
     ''' </summary>
     Public Sub command_station(ByVal type As String)
+        For i As Integer = 1 To ConstNumberOPSWDCS
+            DCS_OPSW(i).logic_number = 0
+        Next
         Select Case type
             Case "DCS50"
                 ' Logic rows are numbered from 1 in display order. Each non-header row is followed
@@ -285,9 +288,8 @@ Partial Public Class frmSettingsHW
                 DCS_OPSW_logic(7).description = "Track power at power on"
                 DCS_OPSW_logic(7).data_type = data_type.combobox
                 LocoPSPower = 7
-                ' Unlike the DCS50 case, which uses its literal row count, the count here comes
-                ' from ConstNumberDCSLogic while only rows 1 to 7 are filled above.
-                NumberDCSLogic = ConstNumberDCSLogic
+                ' As in the DCS50 case, the count is the literal last row filled above.
+                NumberDCSLogic = 7
                 cmd_type = "LocoPS"
                 ' Most switches for this model are blank with def False. Only 4, 5, 13, 14, 22,
                 ' 23, 33 and 34 carry text.
@@ -299,10 +301,10 @@ Partial Public Class frmSettingsHW
                 DCS_OPSW(3).def = False
                 DCS_OPSW(4).description = "Programmer mode only"
                 DCS_OPSW(4).def = True
-                DCS_OPSW(4).logic_number = LocoPSMaster
+                DCS_OPSW(4).logic_number = LocoPSCommand
                 DCS_OPSW(5).description = "Command station master mode"
                 DCS_OPSW(5).def = True
-                DCS_OPSW(5).logic_number = LocoPSCommand
+                DCS_OPSW(5).logic_number = LocoPSMaster
                 DCS_OPSW(6).description = ""
                 DCS_OPSW(6).def = False
                 DCS_OPSW(7).description = ""
@@ -538,8 +540,7 @@ Partial Public Class frmSettingsHW
                 DCS_OPSW_logic(32).description = "Clear all internal memory states"
                 DCS_OPSW_logic(32).data_type = data_type.bool
                 DCS100Reset = 32
-                ' As with LocoPS, the count comes from ConstNumberDCSLogic rather than from the 32
-                ' rows filled above.
+                ' The count comes from ConstNumberDCSLogic, which equals the 32 rows filled above.
                 NumberDCSLogic = ConstNumberDCSLogic
                 ' cmd_type is "DCS100" even when the caller passed "DB150", so code that reads
                 ' cmd_type cannot tell the two apart.

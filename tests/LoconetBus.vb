@@ -86,10 +86,10 @@ Public Class LoconetBus
 
     ''' <summary>
     ''' Starts the main window on COM1 with logging on and alm.dat in this folder, answers its identification as a DCS100
-    ''' behind a LocoBuffer would, and returns it connected. The port settings are the ones named
-    ''' after the program's first command-line argument, as LoconetChecker_Load reads them.
+    ''' (or the station that byte 11 of slot 127 names) behind a LocoBuffer would, and returns it connected. The port
+    ''' settings are the ones named after the program's first command-line argument, as LoconetChecker_Load reads them.
     ''' </summary>
-    Public Function StartMain() As LoconetChecker
+    Public Function StartMain(Optional ByVal station As String = "18") As LoconetChecker
         Dim key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Loconet-Checker")
         Dim arg As String = Environment.GetCommandLineArgs()(1)
         key.SetValue("LocoNetComPort_" & arg, "COM1")
@@ -101,17 +101,17 @@ Public Class LoconetBus
         main.Show()
         key.DeleteValue("LocoNetComPort_" & arg)
         key.DeleteValue("LogLoconet")
-        Identify()
+        Identify(station)
         Return main
     End Function
 
     ''' <summary>Answers the program's identification as a DCS100 behind a LocoBuffer would.</summary>
-    Public Sub Identify()
+    Public Sub Identify(Optional ByVal station As String = "18")
         ' The slot 127 request goes out with its checksum; the interface echoes it.
         Expect("BB 7F 00 3B")
         Send("BB 7F 00")
         ' Slot 127: option switches 3 thrown, 4 and 5 closed (byte 11 = 18h) name a DCS100.
-        Send("E7 0E 7F 00 00 00 00 07 00 00 00 18 00")
+        Send("E7 0E 7F 00 00 00 00 07 00 00 00 " & station & " 00")
         Expect("81 7E")
         Send("81")
         Send("E5 10 50 50 01 00 15 00 00 00 00 03 00 00 00")

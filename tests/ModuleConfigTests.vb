@@ -17,6 +17,17 @@ Public Class ModuleConfigTests
             Assert.Equal("600 seconds", grid(grid.FindRow("       Loco address purge", 1, 1, False, True, False), 2))
             LoconetChecker.frmCommandStationMask.Close()
             main.Close()
+            ' A LocoPS (byte 11 = 0Ch) shows only its own seven rows, and its master mode row follows OpSw 5 (byte 3 = 10h).
+            main = bus.StartMain("0C")
+            main.MenuItemCommandStation.PerformClick()
+            bus.Expect("BB 7F 00 3B")
+            bus.Send("E7 0E 7F 10 00 00 00 07 00 00 00 0C 00")
+            LoconetBus.Pump(500)
+            grid = LoconetChecker.frmCommandStationMask.DCS_grid
+            Assert.Equal(8, grid.Rows.Count)
+            Assert.Equal(True, grid(grid.FindRow("       Command station master mode", 1, 1, False, True, False), 2))
+            LoconetChecker.frmCommandStationMask.Close()
+            main.Close()
         End Using
     End Sub
 
