@@ -139,7 +139,7 @@ Public Class LoconetChecker
 
 
     Public Structure cml_board
-        Dim number As Short 'Adresse
+        Dim number As Integer 'Adresse
         Dim product As String
         Dim cml_type As cml_type 'LocoIO Type
         Dim description As String

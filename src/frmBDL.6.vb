@@ -49,7 +49,7 @@ Partial Public Class frmBDL
             Dim part As String = convert_array.Remove(position, convert_array.Length - position)
             convert_array = convert_array.Remove(0, position + 1)
             ' Boards are stored from index 1, so the array needs Number_CML+1 elements.
-            cml_boards(count_loop).number = CShort(part)
+            cml_boards(count_loop).number = CInt(part)
             position = convert_array.IndexOf(";")
             part = convert_array.Remove(position, convert_array.Length - position)
             convert_array = convert_array.Remove(0, position + 1)

@@ -257,7 +257,7 @@ Partial Public Class frmSettingsHW
                         ' The low byte is byte 13 with bit 7 taken from bit 2 of byte 10. The high
                         ' byte is byte 14 with bit 7 taken from bit 3 of byte 10. For example, 13
                         ' = &H12, 10 = &H04 and 14 = &H01 give &H92 + 256 = 402.
-                        Dim cmlserial As Short = t.Bytes.Item(13) + ((t.Bytes.Item(10) >> 2 And &H1) << 7) + ((t.Bytes(14) + ((t.Bytes.Item(10) >> 3 And &H1) << 7)) * 256)
+                        Dim cmlserial As Integer = t.Bytes.Item(13) + ((t.Bytes.Item(10) >> 2 And &H1) << 7) + ((t.Bytes(14) + ((t.Bytes.Item(10) >> 3 And &H1) << 7)) * 256)
                         ' Only replies with address byte 1 are recorded or counted.
                         If cmladr = 1 Then
                             NumberDevices = NumberDevices + 1

@@ -20,7 +20,7 @@ Partial Public Class frmSettingsHW
         Dim answer1 As MsgBoxResult
         Dim DS64string, BDLstring, PMstring, Sestring, LocoIOstring, var_buffer_string As String
         Dim var_buffer_bl, var_buffer_bl1 As Boolean
-        Dim var_buffer_i16_1, var_buffer_i16_2 As Int16
+        Dim var_buffer_i16_1 As Integer, var_buffer_i16_2 As Int16
 
         myTimer_Autodetect.Enabled = False
         myTimer_Autodetect.Stop()
@@ -113,9 +113,9 @@ Partial Public Class frmSettingsHW
         Next
 
         ' Same selection sort, for CML boards. Every field copied here must also be swapped back
-        ' below, or a board placed later loses that field.
+        ' below, or a board placed later loses that field. CML serials run up to 65535.
         For i = 1 To Number_of_CMLtmp
-            var_buffer_i16_1 = 5000
+            var_buffer_i16_1 = 65536
             k = i
             For j = k To Number_of_CMLtmp
                 If cml_boards_tmp(j).number < var_buffer_i16_1 Then

@@ -37,7 +37,7 @@ Partial Public Class frmSettingsHW
             index = CML_NUM_String.IndexOf(";")
             leer = CML_NUM_String.Remove(index, CML_NUM_String.Length - index)
             CML_NUM_String = CML_NUM_String.Remove(0, index + 1)
-            cml_boards(i).number = CShort(leer)
+            cml_boards(i).number = CInt(leer)
 
             index = CML_NUM_String.IndexOf(";")
             leer = CML_NUM_String.Remove(index, CML_NUM_String.Length - index)

@@ -43,6 +43,10 @@ Public Class SensorViewerTests
     Public Sub DS54SwitchAndAuxInputsTakeTheirOwnPorts()
         Dim ds54 = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Loconet-Checker\DS54")
         ds54.SetValue("DS54_1", "17")
+        ' A SIGM10 whose CML serial is above 32767 gets its own row after the DS54's.
+        Dim key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Loconet-Checker", True)
+        key.SetValue("CMLNumber", "1")
+        key.SetValue("CML", "40000;1;100;False;")
         Using bus As New LoconetBus()
             Dim main As LoconetChecker = Open(bus)
             Dim bdl As frmBDL = LoconetBus.Child(Of frmBDL)(main)
@@ -53,9 +57,12 @@ Public Class SensorViewerTests
             Assert.Equal("DS54_3", bdl.Grid(3, 0))
             Assert.Equal("1", bdl.Grid(3, 3))
             Assert.Equal("1", bdl.Grid(3, 2))
+            Assert.Equal("SIGM40000", bdl.Grid(4, 0))
             Close(main)
         End Using
         ds54.DeleteValue("DS54_1")
+        key.DeleteValue("CMLNumber")
+        key.DeleteValue("CML")
     End Sub
 
     ' The load generator sends speed messages for slot 44 at the rate typed; a cleared rate box is
