@@ -105,12 +105,12 @@ Public Class LoconetBus
         Return main
     End Function
 
-    ''' <summary>Answers the program's identification as a DCS100 behind a LocoBuffer would.</summary>
+    ''' <summary>Answers the program's identification as a DCS100 (or the station byte 11 names) behind a LocoBuffer would.</summary>
     Public Sub Identify(Optional ByVal station As String = "18")
         ' The slot 127 request goes out with its checksum; the interface echoes it.
         Expect("BB 7F 00 3B")
         Send("BB 7F 00")
-        ' Slot 127: option switches 3 thrown, 4 and 5 closed (byte 11 = 18h) name a DCS100.
+        ' Slot 127: option switches 3 thrown, 4 and 5 closed (byte 11 = 18h, the default) name a DCS100.
         Send("E7 0E 7F 00 00 00 00 07 00 00 00 " & station & " 00")
         Expect("81 7E")
         Send("81")
